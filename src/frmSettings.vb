@@ -804,9 +804,9 @@ Public Class frmSettings
             ' 75. "Bottom" places it after the text at x = WMFImageOffsetX. Any other location
             ' places it at half the page width plus the offset, 5 from the top.
             If Settings.ImageLocation = "Bottom" Then
-                e.Graphics.DrawImage(Image.FromFile(imageURL), Settings.WMFImageOffsetX, imageStartPoint.Y, e.PageBounds.Width * 0.5 * Settings.ImageScale / 100, e.PageBounds.Width * 0.5 / sScale * Settings.ImageScale / 100)
+                e.Graphics.DrawImage(Image.FromFile(imageURL), Settings.WMFImageOffsetX, imageStartPoint.Y, CSng(e.PageBounds.Width * 0.5 * Settings.ImageScale / 100), CSng(e.PageBounds.Width * 0.5 / sScale * Settings.ImageScale / 100))
             Else
-                e.Graphics.DrawImage(Image.FromFile(imageURL), e.PageBounds.Width * 0.5 + Settings.WMFImageOffsetX, 5, e.PageBounds.Width * 0.5 * Settings.ImageScale / 100, e.PageBounds.Width * 0.5 / sScale * Settings.ImageScale / 100)
+                e.Graphics.DrawImage(Image.FromFile(imageURL), CSng(e.PageBounds.Width * 0.5 + Settings.WMFImageOffsetX), 5, CSng(e.PageBounds.Width * 0.5 * Settings.ImageScale / 100), CSng(e.PageBounds.Width * 0.5 / sScale * Settings.ImageScale / 100))
             End If
         End If
 

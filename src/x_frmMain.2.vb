@@ -314,7 +314,7 @@ Partial Public Class x_frmMain
         Me.Refresh()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = "Touch-n-Print "
         bShopFitters = DetermineLabelFormat()
         colorIndex = 0

@@ -106,7 +106,7 @@ Partial Public Class x_frmMain
                                     ElseIf RCIMLabelingEnabled Then
                                         PrintRCIMLabel(i)
                                     Else
-                                        PrintLabel(i)
+                                        Me.PrintLabel(i)
                                     End If
                                 ElseIf mySettings.LabelsToPrint = "1" Then
                                     'loop through these labels
@@ -123,7 +123,7 @@ Partial Public Class x_frmMain
                                                     ElseIf RCIMLabelingEnabled Then
                                                         PrintRCIMLabel(j)
                                                     Else
-                                                        PrintLabel(i)
+                                                        Me.PrintLabel(i)
                                                     End If
                                                 End If
                                             End If
@@ -142,7 +142,7 @@ Partial Public Class x_frmMain
                                                 ElseIf RCIMLabelingEnabled Then
                                                     PrintRCIMLabel(j)
                                                 Else
-                                                    PrintLabel(i)
+                                                    Me.PrintLabel(i)
                                                 End If
                                             End If
                                         End If
@@ -289,17 +289,17 @@ Partial Public Class x_frmMain
             filename = openFileDialog1.FileName
             prevFilename = ""
 
-            If Path.GetExtension(openFileDialog1.FileName).ToUpper = ".TNP" Then
+            If IO.Path.GetExtension(openFileDialog1.FileName).ToUpper = ".TNP" Then
                 ' A .tnp file is unzipped before its label list is read.
                 UnzipFile(openFileDialog1.FileName)
                 ILBLList = Read_ILBL_File(openFileDialog1.FileName)
-            ElseIf Path.GetExtension(openFileDialog1.FileName).ToUpper = ".ILBL" Then
+            ElseIf IO.Path.GetExtension(openFileDialog1.FileName).ToUpper = ".ILBL" Then
                 ILBLList = Read_ILBL_File(openFileDialog1.FileName)
             Else
                 MessageBox.Show("The file you selected is not supported by Touch-n-Print.", "Touch-n-Print", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 Exit Sub
             End If
-            fName = Path.GetFileName(openFileDialog1.FileName)
+            fName = IO.Path.GetFileName(openFileDialog1.FileName)
 
             Me.Text = "Touch-n-Print  - " & fName
 
@@ -320,11 +320,39 @@ Partial Public Class x_frmMain
                 MsgBox("Display Nest Failed.")
             End Try
 
-            ' Keeps the folder up to the last backslash: "C:\Jobs\a.tnp" becomes "C:\Jobs". This
-            ' runs even if displaying the nest failed.
-            mySettings.OpenFilePath = openFileDialog1.FileName.Substring(0, openFileDialog1.FileName.LastIndexOf("\"))
+            ' Keeps the folder: "C:\Jobs\a.tnp" becomes "C:\Jobs". This runs even if displaying
+            ' the nest failed.
+            mySettings.OpenFilePath = IO.Path.GetDirectoryName(openFileDialog1.FileName)
 
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The job's ILBL values, one a line, in the order ShowMe takes them; an empty line keeps its
+    ''' place. For a .tnp they come from the .ilbl of the same name that UnzipFile put into the
+    ''' data folder.
+    ''' </summary>
+    Private Function Read_ILBL_File(ByVal fileName As String) As List(Of String)
+        If IO.Path.GetExtension(fileName).ToUpper = ".TNP" Then
+            fileName = IO.Path.Combine(Program.tnpDataLocation, IO.Path.GetFileNameWithoutExtension(fileName) & ".ilbl")
+        End If
+        Return New List(Of String)(File.ReadAllLines(fileName))
+    End Function
+
+    ''' <summary>
+    ''' Unzips a .tnp archive (the job's .ilbl and its Labels\&lt;config&gt;\ folder) into the data
+    ''' folder, over older copies.
+    ''' </summary>
+    Private Sub UnzipFile(ByVal fileName As String)
+        Using archive As Compression.ZipArchive = Compression.ZipFile.OpenRead(fileName)
+            For Each entry As Compression.ZipArchiveEntry In archive.Entries
+                Dim target As String = IO.Path.Combine(Program.tnpDataLocation, entry.FullName)
+                Directory.CreateDirectory(IO.Path.GetDirectoryName(target))
+                If entry.Name <> "" Then
+                    Compression.ZipFileExtensions.ExtractToFile(entry, target, True)
+                End If
+            Next
+        End Using
     End Sub
 
     Private Sub mnuFile_Exit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFile_Exit.Click

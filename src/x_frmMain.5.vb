@@ -561,4 +561,58 @@ Partial Public Class x_frmMain
 		End If
 	End Sub
 
+	''' <summary>
+	''' The arc from pt1 to pt2 with this bulge, the tangent of a quarter of its included angle
+	''' (positive runs counter-clockwise): sets the radius R and gives the centre A, the angles in
+	''' degrees at pt1 (alphafrom) and at the arc's end (alphato), and the signed sweep alphadiff.
+	''' </summary>
+	Private Sub NewBulge(ByVal pt1() As Double, ByVal pt2() As Double, ByVal bulge As Double, ByRef alphafrom As Double, ByRef alphato As Double, ByRef A() As Double, ByRef alphadiff As Double)
+		Dim chord As Double = System.Math.Sqrt((pt2(0) - pt1(0)) ^ 2 + (pt2(1) - pt1(1)) ^ 2)
+		R = CSng(chord * (1 + bulge * bulge) / (4 * System.Math.Abs(bulge)))
+		Dim center As CenterOfCircle = CalculateTheCenter(pt1(0), pt1(1), pt2(0), pt2(1), R, bulge)
+		A = New Double() {center.x, center.y}
+		alphafrom = System.Math.Atan2(pt1(1) - A(1), pt1(0) - A(0)) * 180 / System.Math.PI
+		alphadiff = 4 * System.Math.Atan(bulge) * 180 / System.Math.PI
+		alphato = alphafrom + alphadiff
+	End Sub
+
+	''' <summary>
+	''' For the segment held in x1, y1, x2, y2: sets R, the centre's offsets i and j from the start
+	''' point, and alphafrom and alphato (0 to 360 degrees), between which the arc runs
+	''' counter-clockwise: start to end for a positive bulge, end to start for a negative one.
+	''' </summary>
+	Private Sub Bulge2IJ(ByVal bulge As Double)
+		Dim A() As Double = Nothing
+		Dim startAngle, endAngle, sweep As Double
+		NewBulge(New Double() {x1, y1}, New Double() {x2, y2}, bulge, startAngle, endAngle, A, sweep)
+		i = A(0) - x1
+		j = A(1) - y1
+		startAngle = (startAngle Mod 360 + 360) Mod 360
+		endAngle = (endAngle Mod 360 + 360) Mod 360
+		If bulge > 0 Then
+			alphafrom = startAngle
+			alphato = endAngle
+		Else
+			alphafrom = endAngle
+			alphato = startAngle
+		End If
+	End Sub
+
+	''' <summary>
+	''' The centre of the arc of radius R from (x1, y1) to (x2, y2). It lies on the perpendicular
+	''' through the chord's middle, left of the direction of travel for a positive bulge and right
+	''' for a negative one, and on the other side for an arc of more than a half circle.
+	''' </summary>
+	Private Function CalculateTheCenter(ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal R As Double, ByVal bulge As Double) As CenterOfCircle
+		Dim chord As Double = System.Math.Sqrt((x2 - x1) ^ 2 + (y2 - y1) ^ 2)
+		Dim distance As Double = System.Math.Sqrt(System.Math.Max(0, R * R - chord * chord / 4))
+		If (bulge < 0) Xor (System.Math.Abs(bulge) > 1) Then
+			distance = -distance
+		End If
+		Dim center As CenterOfCircle
+		center.x = (x1 + x2) / 2 - distance * (y2 - y1) / chord
+		center.y = (y1 + y2) / 2 + distance * (x2 - x1) / chord
+		Return center
+	End Function
+
 End Class

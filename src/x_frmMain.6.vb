@@ -553,6 +553,188 @@ Partial Public Class x_frmMain
     Private Sub Print1LabelPerPartToolStripMenuItem_Paint(sender As Object, e As PaintEventArgs) Handles Print1LabelPerPartToolStripMenuItem.Paint
 
     End Sub
+    ''' <summary>
+    ''' Builds the job from the newer sym files, &lt;task&gt;\&lt;code&gt;_sym.xml for each
+    ''' material code. A legacy job is left to BuildNest.
+    ''' </summary>
+    Private Function BuildNewNest() As String
+        If isLegacy Then
+            Return BuildNest()
+        End If
+        SymList = LoadSYMData()
+        Return BuildDrawings(False)
+    End Function
+
+    ''' <summary>
+    ''' Builds the job from the legacy text sym files, &lt;task&gt;\&lt;code&gt;.sym.
+    ''' </summary>
+    Private Function BuildNest() As String
+        Return BuildDrawings(True)
+    End Function
+
+    ''' <summary>
+    ''' Reads the label file, one line per label, into arDrawings and each sheet into nestArr, and
+    ''' lists the nests in cboNests. A sheet starts where the sheet id (field 7) changes; its size
+    ''' and the placement of each of its parts come from the legacy sym file of its material or
+    ''' from SymList. The lines of one part follow each other: the part, its multiplier copies,
+    ''' then the same for each further run of the sheet. Returns "" when the job is built, or the
+    ''' message to show.
+    ''' </summary>
+    Private Function BuildDrawings(ByVal legacy As Boolean) As String
+        If Not File.Exists(mstrLabelTxtPath) Then
+            Return "The label file " & mstrLabelTxtPath & " cannot be found."
+        End If
+        canPaint = False
+        PartPrintedDictionary.Clear()
+
+        Dim srSym As StreamReader = Nothing
+        Dim symLine As String = ""
+        Dim symData() As String = Nothing
+        Dim symSheetsToRun As Integer = 1
+        Dim stock As StockGeometry = Nothing
+        Dim stockIndex As Integer = -1
+        Dim partIndex As Integer = 0
+        Dim strPrevSheetId As String = Nothing
+        Dim strMatDesc As String = ""
+        Dim matCodeIndex As Integer = -1
+        Dim nestId As Integer = 0
+        Dim nestsOfSheet As Integer = 1
+        Dim sheetsToRun As Integer = 1
+        Dim bNewNest As Boolean
+        Dim drawingsCntr As Integer = -1
+        Dim cnt As Integer = 0
+        Dim objectToDraw As Single
+
+        srLabelFile = New StreamReader(mstrLabelTxtPath)
+        Try
+            labelLine = srLabelFile.ReadLine()
+            Do While labelLine IsNot Nothing AndAlso drawingsCntr < arDrawings.Length - 1
+                labelLineData = labelLine.Split(",")
+                If labelLineData(7).Trim() <> strPrevSheetId Then
+                    ' The runs of the sheet before, when each is a nest of its own, come first.
+                    nestId = nestId + nestsOfSheet - 1
+                    If legacy Then
+                        Dim prevMatCodeIndex As Integer = matCodeIndex
+                        Close_Sym_File_Open_Correct_One(strPrevSheetId, nestId, strMatDesc, matCodeIndex, srSym)
+                        If matCodeIndex <> prevMatCodeIndex Then
+                            symLine = srSym.ReadLine()
+                        End If
+                        nestArr(nestId) = New Nest
+                        Do
+                            ProcessSYMReadLine(symData, symLine, symSheetsToRun, srSym, nestArr(nestId))
+                        Loop Until symData(0) = "Stock"
+                    Else
+                        strPrevSheetId = labelLineData(7).Trim()
+                        nestId = nestId + 1
+                        stockIndex = stockIndex + nestsOfSheet
+                        If labelLineData(5).Trim() <> strMatDesc Then
+                            matCodeIndex = matCodeIndex + 1
+                            strMatDesc = labelLineData(5).Trim()
+                            stockIndex = 0
+                        End If
+                        stock = SymList(matCodeIndex).StockList(stockIndex)
+                        nestArr(nestId) = New Nest
+                        nestArr(nestId).materialXDIM = stock.SizeX
+                        nestArr(nestId).materialYDIM = stock.SizeY
+                    End If
+                    nestArr(nestId).nestId = nestId
+                    partIndex = 0
+                    Process_Line_If_Sheets_To_Run(bNewNest, sheetsToRun)
+                    nestsOfSheet = If(mShowRepeatedNests, sheetsToRun, 1)
+                    For run As Integer = 1 To nestsOfSheet - 1
+                        nestArr(nestId + run) = nestArr(nestId).CreateShallowCopy()
+                        nestArr(nestId + run).nestId = nestId + run
+                    Next
+                End If
+
+                drawingsCntr = drawingsCntr + 1
+                PartPrintedDictionary.Add(drawingsCntr, False)
+                arDrawings(drawingsCntr) = New clsDrawing()
+                With arDrawings(drawingsCntr)
+                    .PartName = labelLineData(0).Trim()
+                    .PartDesc = labelLineData(1).Trim()
+                    .LabelQty = Convert.ToInt32(labelLineData(2).Replace(labelPrefixs.Qty, ""))
+                    .PartNestId = labelLineData(3).Replace(labelPrefixs.NestId, "").Trim()
+                    .MatDesc = labelLineData(4).Trim()
+                    .LabelMultiplier = Convert.ToInt32(labelLineData(6))
+                    .SheetId = labelLineData(7).Trim()
+                    .Filename = IO.Path.Combine(mstrAnestPartPath, labelLineData(9).Trim())
+                    .LabelInfo1 = labelLineData(11).Replace(labelPrefixs.Label1, "")
+                    .LabelInfo2 = labelLineData(12).Replace(labelPrefixs.Label2, "")
+                    .LabelInfo3 = labelLineData(13).Replace(labelPrefixs.Label3, "")
+                    .LabelInfo4 = labelLineData(14).Replace(labelPrefixs.Label4, "")
+                    .LabelInfo5 = labelLineData(15)
+                    .LabelInfo6 = labelLineData(16)
+                    .LabelInfo7 = labelLineData(17)
+                    .LabelInfo8 = labelLineData(18)
+                    .WMFFilePath = mstrWMFPath & .PartName.Replace(labelPrefixs.Part, "") & ".wmf"
+                    .NestId = nestId
+                    If legacy Then
+                        ' A placement line: Part SymX SymY RotationAngle PartCenterX PartCenterY
+                        symData = symLine.Split(" ")
+                        .SymX = CSng(Convert.ToDouble(symData(1)))
+                        .SymY = CSng(Convert.ToDouble(symData(2)))
+                        .RotationAngle = CSng(Convert.ToDouble(symData(3)))
+                        .PartCenterX = CSng(Convert.ToDouble(symData(4)))
+                        .PartCenterY = CSng(Convert.ToDouble(symData(5)))
+                        symLine = srSym.ReadLine()
+                    Else
+                        .SymX = stock.Parts(partIndex).X
+                        .SymY = stock.Parts(partIndex).Y
+                        .RotationAngle = stock.Parts(partIndex).Rotation
+                        .PartCenterX = stock.Parts(partIndex).CenterX
+                        .PartCenterY = stock.Parts(partIndex).CenterY
+                    End If
+                End With
+                partIndex = partIndex + 1
+                OpenAndProcessVecFile(drawingsCntr, objectToDraw)
+                TransformPart(drawingsCntr)
+                SetColorIndex(arDrawings(drawingsCntr).Filename, drawingsCntr)
+                If RCIMLabelingEnabled Then
+                    If PartLabelDictionary.ContainsKey(arDrawings(drawingsCntr).PartNestId) Then
+                        Dim labels As System.Collections.Generic.List(Of String) = PartLabelDictionary(arDrawings(drawingsCntr).PartNestId)
+                        arDrawings(drawingsCntr).RCIMLabelFile = labels(0) & ".png"
+                        labels.RemoveAt(0)
+                    End If
+                End If
+
+                Dim multiplier As Integer = arDrawings(drawingsCntr).LabelMultiplier
+                Process_LabelMultiplier_Outside_Loop(multiplier - 1, drawingsCntr, nestId)
+                If mShowRepeatedNests Then
+                    For run As Integer = 1 To sheetsToRun - 1
+                        Process_For_Loop_Advance_Labels(drawingsCntr, cnt, multiplier, nestId + run, labelLineData)
+                        Process_LabelMultiplier_Outside_Loop(multiplier - 1, drawingsCntr, nestId + run)
+                    Next
+                Else
+                    ' The labels of the further runs are printable but not drawn.
+                    For copy As Integer = 1 To (sheetsToRun - 1) * multiplier
+                        Process_For_Loop_Advance_Labels(drawingsCntr, cnt, multiplier, nestId, labelLineData)
+                    Next
+                End If
+                labelLine = srLabelFile.ReadLine()
+            Loop
+            If drawingsCntr < arDrawings.Length - 1 Then
+                Return "The label file " & mstrLabelTxtPath & " holds fewer than " & arDrawings.Length & " labels."
+            End If
+        Catch ex As IOException
+            Return ex.Message
+        Finally
+            srLabelFile.Close()
+            If srSym IsNot Nothing Then
+                srSym.Close()
+            End If
+        End Try
+
+        totalNests = nestId + nestsOfSheet - 1
+        cboNests.Items.Clear()
+        For n As Integer = 1 To totalNests
+            cboNests.Items.Add("Nest " & n & ": " & nestArr(n).materialXDIM & " x " & nestArr(n).materialYDIM)
+        Next
+        NestIndexLabel.Text = "1: of " & totalNests & " nests"
+        canPaint = True
+        Return ""
+    End Function
+
     Private Function LoadSYMData() As Generic.List(Of GeometricInsertionResults)
         Dim symList As New Generic.List(Of GeometricInsertionResults)
         'LOAD SYM FILE(S)

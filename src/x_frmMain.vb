@@ -18,7 +18,7 @@ Partial Public Class x_frmMain
 
     'Print Doc
 
-    Private arDrawings() As clsDrawing
+    Private arDrawings() As clsDrawing = {}
 
 
     Dim graphx As Graphics
