@@ -579,7 +579,7 @@ Partial Public Class x_frmMain
         ' Width comes from materialYDIM and height from materialXDIM, and the rectangle's bottom
         ' sits on the 80-pixel baseline. With XDIM 48, YDIM 96 and scale 5, this draws a 480 by
         ' 240 box.
-        graphx.DrawRectangle(highlightPen, 0, Me.ClientSize.Height - 80 - nestArr(displayNestId).materialXDIM * scaleFactor, nestArr(displayNestId).materialYDIM * scaleFactor, nestArr(displayNestId).materialXDIM * scaleFactor)
+        graphx.DrawRectangle(highlightPen, 0, CSng(Me.ClientSize.Height - 80 - nestArr(displayNestId).materialXDIM * scaleFactor), CSng(nestArr(displayNestId).materialYDIM * scaleFactor), CSng(nestArr(displayNestId).materialXDIM * scaleFactor))
         graphx_Transform.Dispose()
         testTransform.Dispose()
         scaledGraphics.Dispose()
