@@ -1,0 +1,64 @@
+''' <summary>Issue "Build, start and CI": the start through Sub Main, empty and with a job.</summary>
+Public Class StartTests
+
+    ''' <summary>Runs Sub Main with these arguments; while its window is up, look is called with it
+    ''' and the window is then closed through File > Exit.</summary>
+    Private Shared Sub StartAndExit(args() As String, look As Action(Of TouchnPrint.x_frmMain))
+        Dim failure As Exception = Nothing
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick, Sub()
+                                   timer.Stop()
+                                   Dim form = Application.OpenForms.OfType(Of TouchnPrint.x_frmMain)().Single()
+                                   Try
+                                       look(form)
+                                   Catch ex As Exception
+                                       failure = ex
+                                   End Try
+                                   ClickMenu(form, "mnuFile_Exit")
+                               End Sub
+        timer.Start()
+        TouchnPrint.Program.Main(args)
+        If failure IsNot Nothing Then
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub StartsEmptyAndWaitsForAJob()
+        OnUi(Sub()
+                 Dim menus As String = Nothing
+                 Dim said As List(Of String) = Nothing
+                 StartAndExit(New String() {},
+                              Sub(form)
+                                  menus = String.Join(",", DirectCast(Member(form, "menuStrip1"), MenuStrip).Items.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+                                  Assert.Equal("0 of 0 nests", DirectCast(Member(form, "NestIndexLabel"), Label).Text)
+                                  said = Answering(Sub()
+                                                       Mouse(form, "MouseClick", New Point(200, 150))
+                                                       ClickMenu(form, "button1")
+                                                       ClickMenu(form, "PrintSheetToolStripMenuItem")
+                                                   End Sub, DialogResult.Yes)
+                              End Sub)
+                 Assert.Equal("&File,Print,Help,About", menus)
+                 Assert.Equal({"Would you like to print all the labels on the current page?"}, said)
+                 Assert.True(Directory.Exists(TouchnPrint.Program.tnpDataLocation))
+             End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("stubs/sample/legacy.ilbl")>
+    <InlineData("stubs/sample/xml.ilbl")>
+    Public Sub StartsWithAJobGivenOnTheCommandLine(ilbl As String)
+        OnUi(Sub()
+                 Dim nests As String = Nothing
+                 Dim count As Integer
+                 StartAndExit(Values(ilbl).ToArray(),
+                              Sub(form)
+                                  nests = DirectCast(Member(form, "NestIndexLabel"), Label).Text
+                                  count = Drawings(form).Count(Function(d) d IsNot Nothing AndAlso d.Path IsNot Nothing)
+                              End Sub)
+                 Assert.Equal("1: of 3 nests", nests)
+                 Assert.Equal(7, count)
+             End Sub)
+    End Sub
+
+End Class
