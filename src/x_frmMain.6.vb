@@ -388,10 +388,9 @@ Partial Public Class x_frmMain
         arDrawings(drawingsCntr).MouseOver = arDrawings(drawingsCntr - 1).MouseOver
 
         If mShowRepeatedNests Then
-            ' i here is the form-level Double field; the counter in
-            ' Process_LabelMultiplier_Outside_Loop is a separate local. When i is 0 the copy takes
-            ' prevNestID. Otherwise it adds i / 10 + 0.1 to the previous drawing's id, so i = 1
-            ' adds 0.2.
+            ' i is the copy counter of Process_LabelMultiplier_Outside_Loop. When i is 0 the copy
+            ' takes prevNestID. Otherwise it adds i / 10 + 0.1 to the previous drawing's id, so
+            ' i = 1 adds 0.2.
             If i = 0 Then
                 arDrawings(drawingsCntr).NestId = prevNestID
             Else
@@ -447,7 +446,8 @@ Partial Public Class x_frmMain
     End Function
     Private Function Process_LabelMultiplier_Outside_Loop(ByRef thisSheetsToRun As Integer, ByRef drawingsCntr As Integer, prevNestId As Integer) As Integer
         ' Appends thisSheetsToRun drawings, one per call. A count of zero or less appends none.
-        For i As Integer = 0 To (thisSheetsToRun - 1)
+        ' The counter is the form's field i, which Process_LabelMultiplier_Inside_Loop reads.
+        For i = 0 To (thisSheetsToRun - 1)
             Process_LabelMultiplier_Inside_Loop(drawingsCntr, prevNestId)
         Next i
     End Function

@@ -57,6 +57,9 @@ Public Module Driver
         Dim t As Type = If(TypeOf target Is Type, DirectCast(target, Type), target.GetType())
         Dim p As PropertyInfo = t.GetProperty(name, AllMembers)
         If p IsNot Nothing Then Return p.GetValue(If(TypeOf target Is Type, Nothing, target))
+        Do Until t.GetField(name, AllMembers) IsNot Nothing
+            t = t.BaseType
+        Loop
         Return t.GetField(name, AllMembers).GetValue(If(TypeOf target Is Type, Nothing, target))
     End Function
 
