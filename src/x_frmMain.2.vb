@@ -194,7 +194,7 @@ Partial Public Class x_frmMain
         Me.mstrAnestPartPath = AnestPartPath
         ' WMF files are expected in a folder beside the part file's folder. For C:\job\parts\a.prt
         ' this gives C:\job\wmffiles\.
-        Me.mstrWMFPath = Directory.GetParent(AnestPartPath).FullName() & "\wmffiles\"
+        Me.mstrWMFPath = IO.Path.Combine(Directory.GetParent(AnestPartPath).FullName(), "wmffiles") & IO.Path.DirectorySeparatorChar
         Me.mMatCodes = MatCodes.Split("=")
         Me.mShowRepeatedNests = ShowRepeatedNests
         Me.mIncludePartImage = IncludePartImage

@@ -354,7 +354,7 @@ Partial Public Class x_frmMain
 
 			' Only the file name part of RCIMLabelFile is kept; the file is looked up under
 			' tnpDataLocation\Labels\RCIMLabelingConfig.
-			Dim psFile As String = tnpDataLocation & "\Labels\" & RCIMLabelingConfig & "\" & System.IO.Path.GetFileName(arDrawings(indexToPrint).RCIMLabelFile)
+			Dim psFile As String = System.IO.Path.Combine(tnpDataLocation, "Labels", RCIMLabelingConfig, System.IO.Path.GetFileName(arDrawings(indexToPrint).RCIMLabelFile))
 			' PrintImage reads the path from this field, because the PrintPage handler receives no
 			' other argument.
 			imageFile = psFile

@@ -523,7 +523,7 @@ Partial Public Class x_frmMain
                                        MessageBoxButtons.YesNo)
         If messageBoxVB = Windows.Forms.DialogResult.Yes Then
             ' Grab all file names in the same directory as the drawings
-            Dim filePath As String = arDrawings(0).WMFFilePath.Substring(0, arDrawings(0).WMFFilePath.LastIndexOf("\") + 1)
+            Dim filePath As String = IO.Path.GetDirectoryName(arDrawings(0).WMFFilePath)
             Dim fileNames As String() = IO.Directory.GetFiles(filePath)
 
             For x = 0 To fileNames.Length - 1

@@ -117,6 +117,15 @@ Public Module Driver
                End Sub
     End Function
 
+    ''' <summary>File > Open on the main window, choosing jobFile in the file dialog.</summary>
+    Public Function OpenFile(form As Form, jobFile As String, ParamArray moreAnswers() As Object) As List(Of String)
+        Dim answers As New List(Of Object) From {ChooseFile(DirectCast(Member(form, "openFileDialog1"), FileDialog), jobFile)}
+        answers.AddRange(moreAnswers)
+        Dim said = Answering(Sub() ClickMenu(form, "mnuFile_Open"), answers.ToArray())
+        form.Refresh()
+        Return said
+    End Function
+
     Public Function Values(ilblFile As String) As List(Of String)
         Return File.ReadAllLines(Path.Combine(Root, ilblFile)).ToList()
     End Function
@@ -136,9 +145,18 @@ Public Module Driver
 
     ''' <summary>A point of the window inside the part as it was last painted.</summary>
     Public Function PointIn(form As Form, index As Integer) As Point
-        Dim scans As RectangleF() = Drawings(form)(index).region.GetRegionScans(New Drawing2D.Matrix())
-        Dim widest As RectangleF = scans.OrderByDescending(Function(r) r.Width * r.Height).First()
-        Return Point.Round(New PointF(widest.X + widest.Width / 2, widest.Y + widest.Height / 2))
+        Dim region As Region = Drawings(form)(index).region
+        Dim bounds As RectangleF
+        Using g As Graphics = form.CreateGraphics()
+            bounds = region.GetBounds(g)
+        End Using
+        Dim center As New PointF(bounds.X + bounds.Width / 2, bounds.Y + bounds.Height / 2)
+        Dim inside = From x In Enumerable.Range(CInt(bounds.Left), CInt(bounds.Width))
+                     From y In Enumerable.Range(CInt(bounds.Top), CInt(bounds.Height))
+                     Where region.IsVisible(x, y)
+                     Order By (x - center.X) ^ 2 + (y - center.Y) ^ 2
+                     Select New Point(x, y)
+        Return inside.First()
     End Function
 
     Public Sub Mouse(form As Form, eventName As String, where As Point, Optional button As MouseButtons = MouseButtons.Left)

@@ -38,8 +38,7 @@ Public Class JobTests
         OnUi(Sub()
                  Dim form As New x_frmMain
                  form.Show()
-                 Answering(Sub() ClickMenu(form, "mnuFile_Open"), ChooseFile(DirectCast(Member(form, "openFileDialog1"), FileDialog), jobFile))
-                 form.Refresh()
+                 OpenFile(form, jobFile)
                  Assert.Equal("Touch-n-Print  - " & Path.GetFileName(jobFile), form.Text)
                  Assert.Equal("1: of 3 nests", DirectCast(Member(form, "NestIndexLabel"), Label).Text)
                  Assert.Equal(3, DirectCast(Member(form, "cboNests"), ComboBox).Items.Count)
@@ -61,7 +60,7 @@ Public Class JobTests
         OnUi(Sub()
                  Dim form As New x_frmMain
                  form.Show()
-                 Dim said = Answering(Sub() ClickMenu(form, "mnuFile_Open"), ChooseFile(DirectCast(Member(form, "openFileDialog1"), FileDialog), "stubs/sample/labels.txt"), DialogResult.OK)
+                 Dim said = OpenFile(form, "stubs/sample/labels.txt", DialogResult.OK)
                  Assert.Equal("The file you selected is not supported by Touch-n-Print.", said(1))
                  Assert.Equal("0 of 0 nests", DirectCast(Member(form, "NestIndexLabel"), Label).Text)
              End Sub)
