@@ -47,7 +47,7 @@ Public Module Driver
                                  End Sub)
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
-        Assert.True(thread.Join(240000), "the UI thread did not finish")
+        Assert.True(thread.Join(90000), "the UI thread did not finish")
         If failure IsNot Nothing Then
             Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
         End If

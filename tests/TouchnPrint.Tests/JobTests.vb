@@ -101,6 +101,20 @@ Public Class JobTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub HoveringAPartHighlightsIt()
+        OnUi(Sub()
+                 Dim form = ShowJob(Values("stubs/sample/xml.ilbl"))
+                 Dim before = Painted(form)
+                 Mouse(form, "MouseMove", PointIn(form, 2))
+                 Assert.True(Drawings(form)(2).MouseOver)
+                 Dim yellow = Function(picture As Bitmap) Enumerable.Range(0, picture.Width * picture.Height).Count(Function(n) picture.GetPixel(n Mod picture.Width, n \ picture.Width).ToArgb() = Color.Yellow.ToArgb())
+                 Assert.True(yellow(Painted(form)) > yellow(before) * 2)
+                 Mouse(form, "MouseMove", New Point(1, 1))
+                 Assert.False(Drawings(form)(2).MouseOver)
+             End Sub)
+    End Sub
+
     <Theory>
     <InlineData(True, "1 2 1 2 3 3 3", 3)>
     <InlineData(False, "1 1.1001 1 1.2001 2 2 2", 2)>
