@@ -206,7 +206,7 @@ Partial Public Class x_frmMain
         Me.rcimVersion = rcimVersion
         Me.isLegacy = isLegacy
 
-        If RCIMLabelingConfig IsNot "" Then
+        If RCIMLabelingConfig <> "" Then
             RCIMLabelingEnabled = True
             Try
                 tnpDataLocation = Program.tnpDataLocation

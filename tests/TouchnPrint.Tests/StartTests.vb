@@ -51,13 +51,17 @@ Public Class StartTests
         OnUi(Sub()
                  Dim nests As String = Nothing
                  Dim count As Integer
-                 StartAndExit(Values(ilbl).ToArray(),
+                 Dim labelImages As Boolean = True
+                 ' Each argument a string object of its own, as the runtime hands them over.
+                 StartAndExit(Values(ilbl).Select(Function(v) String.Copy(v)).ToArray(),
                               Sub(form)
                                   nests = DirectCast(Member(form, "NestIndexLabel"), Label).Text
                                   count = Drawings(form).Count(Function(d) d IsNot Nothing AndAlso d.Path IsNot Nothing)
+                                  labelImages = Member(form, "RCIMLabelingEnabled")
                               End Sub)
                  Assert.Equal("1: of 3 nests", nests)
                  Assert.Equal(7, count)
+                 Assert.False(labelImages)
              End Sub)
     End Sub
 
