@@ -40,17 +40,17 @@ Partial Public Class x_frmMain
                 Dim img As Image = Image.FromFile(arDrawings(indexToPrint).WMFFilePath)
 
                 If mySettings.ImageLocation = "Bottom" Then
-                    ' At the bottom, the longer side is scaled to 75 before ImageScale is applied,
-                    ' and the image starts below the last text line.
+                    ' At the bottom, the longer side is scaled to 75 before the ImageScale percent is
+                    ' applied, and the image starts below the last text line.
                     Dim imageDimensions As ImageDimensions = GetScaledImageSize(img, 75)
 
-                    e.Graphics.DrawImage(Image.FromFile(arDrawings(indexToPrint).WMFFilePath), 0 + mySettings.WMFImageOffsetX, yOffset, imageDimensions.Width * (mySettings.ImageScale), imageDimensions.Height * (mySettings.ImageScale))
+                    e.Graphics.DrawImage(Image.FromFile(arDrawings(indexToPrint).WMFFilePath), 0 + mySettings.WMFImageOffsetX, yOffset, imageDimensions.Width * (mySettings.ImageScale / 100), imageDimensions.Height * (mySettings.ImageScale / 100))
                 Else
                     ' Otherwise the longer side is scaled to 100 and the image is right-aligned to
                     ' the page width at top 10, beside the text.
                     Dim imageDimensions As ImageDimensions = GetScaledImageSize(img, 100)
 
-                    e.Graphics.DrawImage(Image.FromFile(arDrawings(indexToPrint).WMFFilePath), e.PageBounds.Width - (imageDimensions.Width * mySettings.ImageScale) + mySettings.WMFImageOffsetX, 10, imageDimensions.Width * (mySettings.ImageScale), imageDimensions.Height * mySettings.ImageScale)
+                    e.Graphics.DrawImage(Image.FromFile(arDrawings(indexToPrint).WMFFilePath), e.PageBounds.Width - (imageDimensions.Width * mySettings.ImageScale / 100) + mySettings.WMFImageOffsetX, 10, imageDimensions.Width * (mySettings.ImageScale / 100), imageDimensions.Height * mySettings.ImageScale / 100)
                 End If
             End If
         End If

@@ -98,10 +98,17 @@ Public Class PrintTests
         OnUi(Sub()
                  Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Bravinor\TNP").SetValue("ShopFitters", "1")
                  Dim form = ShowSample()
-                 Dim text = PdfText(Printed(Sub() ClickPart(form, 0)).Single())
+                 Dim pdf = Printed(Sub() ClickPart(form, 0)).Single()
                  For Each line In {"Job # Job 1001", "Item # Cabinet 1", "Desc # DESC: Side panel", "Colour: MATERIAL# Birch Ply 18", "Qty# 3", "Grain long"}
-                     Assert.Contains(line, text)
+                     Assert.Contains(line, PdfText(pdf))
                  Next
+                 ' The part image fits beside the text: the page stays mostly white.
+                 Dim page = Path.Combine(Path.GetTempPath(), "shopfitters")
+                 Process.Start("pdftoppm", "-png -r 40 -singlefile """ & pdf & """ " & page).WaitForExit()
+                 Using picture As New Bitmap(page & ".png")
+                     Dim dark = Enumerable.Range(0, picture.Width * picture.Height).Count(Function(n) picture.GetPixel(n Mod picture.Width, n \ picture.Width).GetBrightness() < 0.5)
+                     Assert.InRange(dark / (picture.Width * picture.Height), 0.001, 0.2)
+                 End Using
              End Sub)
     End Sub
 
