@@ -130,8 +130,8 @@ Partial Public Class x_frmMain
 #Region " Form Events "
 
     ''' <summary>
-    ''' Sets NoSymLegacy, which makes DisplayNest treat the job as legacy. This overload sets no WMF
-    ''' path and no label config.
+    ''' Sets NoSymLegacy, which makes DisplayNest treat the job as legacy. This overload sets no
+    ''' label config.
     ''' </summary>
     Public Sub ShowMe(ByVal AnestTaskPath As String, ByVal AnestPartPath As String, ByVal LabelTxtPath As String, ByVal MatCodes As String, ByVal TotalDrawings As Integer, ByVal ShowRepeatedNests As Boolean, ByVal IncludePartImage As Boolean)
         RCIMLabelingEnabled = False
@@ -140,6 +140,7 @@ Partial Public Class x_frmMain
         Me.mstrLabelTxtPath = LabelTxtPath
         Me.mstrAnestTaskPath = AnestTaskPath
         Me.mstrAnestPartPath = AnestPartPath
+        Me.mstrWMFPath = IO.Path.Combine(Directory.GetParent(AnestPartPath).FullName(), "wmffiles") & IO.Path.DirectorySeparatorChar
         ' Material codes are separated by "=".
         Me.mMatCodes = MatCodes.Split("=")
         Me.mShowRepeatedNests = ShowRepeatedNests

@@ -510,7 +510,7 @@ Partial Public Class x_frmMain
         Try
             ' The help file is looked for next to the executable. Any failure to start it shows
             ' the not-found message.
-            Process.Start(Application.StartupPath & "\TouchNPrintHelp.chm")
+            Process.Start(IO.Path.Combine(Application.StartupPath, "TouchNPrintHelp.chm"))
         Catch
             MessageBox.Show("Touch-n-Print Help File Cannot Be Found", "Touch-n-Print Help File")
         End Try
@@ -527,7 +527,7 @@ Partial Public Class x_frmMain
             Dim fileNames As String() = IO.Directory.GetFiles(filePath)
 
             For x = 0 To fileNames.Length - 1
-                For y = 1 To arDrawings.Length - 1
+                For y = 0 To arDrawings.Length - 1
                     ' Names are compared without regard to case. Exit For stops at the first
                     ' matching drawing, so each file in the folder yields at most one label, and a
                     ' file with no matching drawing yields none.

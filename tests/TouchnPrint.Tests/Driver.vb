@@ -190,6 +190,11 @@ Public Module Driver
         Return Run("pdftotext", "-layout """ & pdf & """ -")
     End Function
 
+    ''' <summary>The part name on a printed label's first line.</summary>
+    Public Function LabelPart(pdf As String) As String
+        Return PdfText(pdf).Split(ControlChars.Lf)(0).Replace("PART:", "").Trim()
+    End Function
+
     Public Function PdfPages(pdf As String) As Integer
         Return CInt(Run("pdfinfo", """" & pdf & """").Split(ControlChars.Lf).First(Function(l) l.StartsWith("Pages:")).Substring(6))
     End Function

@@ -57,7 +57,7 @@ Public Class PrintTests
                  vals(5) = showRepeated.ToString()
                  Dim form = ShowJob(vals)
                  Dim pdfs = Printed(Sub() Answering(Sub() ClickMenu(form, item), DialogResult.Yes))
-                 Assert.Equal(parts, String.Join(" ", pdfs.Select(Function(pdf) PdfText(pdf).Split(ControlChars.Lf)(0).Replace("PART:", "").Trim()).OrderBy(Function(name) name)))
+                 Assert.Equal(parts, String.Join(" ", pdfs.Select(AddressOf LabelPart).OrderBy(Function(name) name)))
              End Sub)
     End Sub
 

@@ -146,15 +146,13 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub HelpAndAboutSayWhatTheyHave()
+    Public Sub HelpAndAboutHaveWhatTheyShow()
         OnUi(Sub()
                  Dim form As New x_frmMain
-                 Dim said = Answering(Sub()
-                                          ClickMenu(form, "HelpToolStripMenuItem1")
-                                          ClickMenu(form, "HelpToolStripMenuItem")
-                                      End Sub, DialogResult.OK, DialogResult.OK)
-                 Assert.Equal("Touch-n-Print Help File Cannot Be Found", said(0))
-                 Assert.StartsWith("Touch-N-Print 20XX" & Environment.NewLine & "Version Number: 20XX.0.0.1" & Environment.NewLine & "Build Date: ", said(1))
+                 Dim said = Answering(Sub() ClickMenu(form, "HelpToolStripMenuItem"), DialogResult.OK)
+                 Assert.StartsWith("Touch-N-Print 20XX" & Environment.NewLine & "Version Number: 20XX.0.0.1" & Environment.NewLine & "Build Date: ", said(0))
+                 ' Help starts the help file beside the program; opening it is the Windows shell's part.
+                 Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(New Uri(GetType(x_frmMain).Assembly.CodeBase).LocalPath), "TouchNPrintHelp.chm")))
              End Sub)
     End Sub
 

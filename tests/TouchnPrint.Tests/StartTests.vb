@@ -65,4 +65,17 @@ Public Class StartTests
              End Sub)
     End Sub
 
+    ''' <summary>Issue "Print 1 Label Per Part, part images on a seven-value start": a seven-value
+    ''' start of a job whose first label's part is on no other label.</summary>
+    <Fact>
+    Public Sub PrintsOneLabelWithItsImageForEachDistinctPartOfASevenValueStart()
+        OnUi(Sub()
+                 Dim pdfs As List(Of String) = Nothing
+                 StartAndExit({"stubs/sample/task", "stubs/sample/parts", "tests/TouchnPrint.Tests/FirstPartUnique.txt", "MDF12", "2", "True", "True"},
+                              Sub(form) pdfs = Printed(Sub() Answering(Sub() ClickMenu(form, "Print1LabelPerPartToolStripMenuItem"), DialogResult.Yes)))
+                 Assert.Equal({"PARTA", "PARTC"}, pdfs.Select(AddressOf LabelPart).OrderBy(Function(name) name))
+                 Assert.All(pdfs, Sub(pdf) Assert.Equal(1, PdfImages(pdf)))
+             End Sub)
+    End Sub
+
 End Class
