@@ -94,8 +94,8 @@ Public Class clsSettings
         EnableLabelMultiplier = GetSetting("Touch-n-print", "UserSettings", "EnableLabelMultiplier", "1")
         LabelMultiplier = GetSetting("Touch-n-print", "UserSettings", "LabelMultiplier", "1")
 
-        EnableDoubleDown = GetSetting("Touch-n-print", "UserSettings", "EnableDoubleDown", "1")
-        DoubleDownThreshold = GetSetting("Touch-n-print", "UserSettings", "DoubleDownThreshold", "1")
+        EnableDoubleDown = GetSetting("Touch-n-print", "UserSettings", "EnableDoubleDown", "0")
+        DoubleDownThreshold = GetSetting("Touch-n-print", "UserSettings", "DoubleDownThreshold", "36")
         DoubleDownOrientation = GetSetting("Touch-n-print", "UserSettings", "DoubleDownOrientation", "0")
     End Sub
 
@@ -185,7 +185,7 @@ Public Class clsSettings
     ''' called. A default changed here does not change the fallback New uses when a key is missing.
     ''' </summary>
     Public Sub RestoreDefaults()
-        openFilePth = "0"
+        openFilePth = "C:\Program Files\BraviNor.com, Inc\Touch-n-Print"
         labelsPrint = "0"
         ' Queries Windows instead of using a fixed value. It may show a message box and leave the
         ' printer as "".

@@ -166,6 +166,7 @@ Public Class frmSettings
         ' The saved name is shown as text even if that printer is no longer installed.
         cboPrinters.Text = Settings.Printer
 
+        cboImageLocations.Items.Clear()
         cboImageLocations.Items.Add("Bottom")
         cboImageLocations.Items.Add("Right")
 
@@ -397,15 +398,17 @@ Public Class frmSettings
 
     ''' <summary>
     ''' Same pattern for the date font size, but dots are kept and the range is above 0 and below
-    ''' 100. So "12.5" is accepted and "100" drops to "10".
+    ''' 100. So "12.5" is accepted, "100" drops to "10", and text that is no number, such as "." or
+    ''' "12.5.", loses its last character too.
     ''' </summary>
     Private Sub txtFontSize_TextChanged(sender As Object, e As EventArgs) Handles txtDateFS.TextChanged
         Dim sNewText As String
+        Dim size As Single
         sNewText = System.Text.RegularExpressions.Regex.Replace(txtDateFS.Text, "[^0-9.]", "")
 
         ' Ensure sNewText is not empty
         If Not String.IsNullOrEmpty(sNewText) Then
-            If Convert.ToSingle(sNewText) < 100 And Convert.ToSingle(sNewText) > 0 Then
+            If Single.TryParse(sNewText, size) AndAlso size < 100 And size > 0 Then
                 ' This is written straight into Settings.FontSize as the user types. It is also
                 ' written when LoadData assigns txtDateFS.Text.
                 Settings.FontSize = Convert.ToSingle(sNewText)
@@ -474,6 +477,7 @@ Public Class frmSettings
         Dim dlg As New PrintPreviewDialog()
         dlg.Document = printDocument1
         dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 
     ''' <summary>
@@ -717,6 +721,7 @@ Public Class frmSettings
 
                     startPoint34 = New Point(e.PageBounds.Width * 0.5, startPoint33.Y)
                     e.Graphics.DrawString("LABEL8GHIJKLMNOPQRST", font0, Brushes.Black, 0, startY)
+                    startY += Settings.FontSize + Settings.FontSize / 4
 
                     imageStartPoint = New Point(0, startY)
                 End If
@@ -804,22 +809,23 @@ Public Class frmSettings
             ' 75. "Bottom" places it after the text at x = WMFImageOffsetX. Any other location
             ' places it at half the page width plus the offset, 5 from the top.
             If Settings.ImageLocation = "Bottom" Then
-                e.Graphics.DrawImage(Image.FromFile(imageURL), Settings.WMFImageOffsetX, imageStartPoint.Y, CSng(e.PageBounds.Width * 0.5 * Settings.ImageScale / 100), CSng(e.PageBounds.Width * 0.5 / sScale * Settings.ImageScale / 100))
+                e.Graphics.DrawImage(img, Settings.WMFImageOffsetX, imageStartPoint.Y, CSng(e.PageBounds.Width * 0.5 * Settings.ImageScale / 100), CSng(e.PageBounds.Width * 0.5 / sScale * Settings.ImageScale / 100))
             Else
-                e.Graphics.DrawImage(Image.FromFile(imageURL), CSng(e.PageBounds.Width * 0.5 + Settings.WMFImageOffsetX), 5, CSng(e.PageBounds.Width * 0.5 * Settings.ImageScale / 100), CSng(e.PageBounds.Width * 0.5 / sScale * Settings.ImageScale / 100))
+                e.Graphics.DrawImage(img, CSng(e.PageBounds.Width * 0.5 + Settings.WMFImageOffsetX), 5, CSng(e.PageBounds.Width * 0.5 * Settings.ImageScale / 100), CSng(e.PageBounds.Width * 0.5 / sScale * Settings.ImageScale / 100))
             End If
+            img.Dispose()
         End If
 
-        ' X and Y come straight from the text boxes. CSng throws on empty or non-numeric text
-        ' while the box is checked.
+        ' X, Y and the font size come straight from the text boxes. CSng and Convert.ToSingle
+        ' throw on empty or non-numeric text while the box is checked.
         If CheckBoxPrinter.Checked = True Then
-            Dim fontPrinterName As Font = New Font(FontFamily.GenericSansSerif, Convert.ToInt16(txtPrintFS.Text))
-            e.Graphics.DrawString(Settings.Printer, font0, Brushes.Black, CSng(txtPrintX.Text), CSng(txtPrintY.Text))
+            Dim fontPrinterName As Font = New Font(FontFamily.GenericSansSerif, Convert.ToSingle(txtPrintFS.Text))
+            e.Graphics.DrawString(Settings.Printer, fontPrinterName, Brushes.Black, CSng(txtPrintX.Text), CSng(txtPrintY.Text))
         End If
 
         If CheckBoxDateTime.Checked = True Then
-            Dim fontDateTime As Font = New Font(FontFamily.GenericSansSerif, Convert.ToInt16(txtDateFS.Text))
-            e.Graphics.DrawString(DateTime.Now, font0, Brushes.Black, CSng(txtDateX.Text), CSng(txtDateY.Text))
+            Dim fontDateTime As Font = New Font(FontFamily.GenericSansSerif, Convert.ToSingle(txtDateFS.Text))
+            e.Graphics.DrawString(DateTime.Now, fontDateTime, Brushes.Black, CSng(txtDateX.Text), CSng(txtDateY.Text))
         End If
         e.Cancel = True
     End Sub

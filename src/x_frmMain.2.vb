@@ -242,16 +242,14 @@ Partial Public Class x_frmMain
 
                 End If
             Catch e As Exception
-                ' Read errors go only to the console, and the form carries on without the
-                ' remaining entries.
-                Console.WriteLine("The file could not be read:")
-                Console.WriteLine(e.Message)
+                ' A read error is shown, and the form carries on without the remaining entries.
+                MessageBox.Show("The file could not be read:" & Environment.NewLine & e.Message)
             End Try
         End If
     End Sub
 
     Public Sub DisplayNest()
-        Dim errMessage As String
+        Dim errMessage As String = ""
         Try
             ' When no version came from the caller, it is read from the registry, with a default
             ' used when the value is absent.
@@ -362,6 +360,7 @@ Partial Public Class x_frmMain
             If arDrawings(idx).NestId = displayNestId Then
                 ' Work on a clone so the stored path stays in model units. Transforming it in
                 ' place would compound the transform on every paint.
+                scaledGraphics.Dispose()
                 scaledGraphics = arDrawings(idx).Path.Clone()
                 scaledGraphics.Transform(graphx_Transform)
                 ' There are four states. Clicked and hovered gets a white outline plus a fill.
@@ -584,6 +583,8 @@ Partial Public Class x_frmMain
         graphx_Transform.Dispose()
         testTransform.Dispose()
         scaledGraphics.Dispose()
+        myPen.Dispose()
+        highlightPen.Dispose()
     End Sub
     Private Function DrawRotationArrow(ByVal graphx As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal fontSize As Integer, ByVal rotationAngle As Integer, wasClicked As Boolean)
         Dim rect As New Rectangle(x, y, fontSize, fontSize)

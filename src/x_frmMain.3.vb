@@ -45,6 +45,7 @@ Partial Public Class x_frmMain
             End If
 
             g.ResetTransform()
+            path.Dispose()
         End Using
 
     End Sub
@@ -159,15 +160,16 @@ Partial Public Class x_frmMain
         ElseIf e.Button = MouseButtons.Right Then
             Dim tt As New frmToolTip
 
-            ' These are the client coordinates of the cursor, offset by 10 pixels.
-            tt.Left = Me.PointToClient(Cursor.Position).X + 10
-            tt.Top = Me.PointToClient(Cursor.Position).Y + 10
+            ' The window opens 10 pixels right of and below the cursor, in screen coordinates.
+            tt.Left = Cursor.Position.X + 10
+            tt.Top = Cursor.Position.Y + 10
 
 
             ' The details come from the last mouse move, not from hit testing this click.
             tt.ShowMe(toolTipPart, toolTipFileName, "QTY: " & toolTipQty)
             tt.ShowDialog()
             tt.BringToFront()
+            tt.Dispose()
         End If
 
     End Sub
@@ -176,6 +178,8 @@ Partial Public Class x_frmMain
         If bIgnoreMouse Then Return
 
         Dim i As Integer
+        ' Set once a part under the pointer is found, so the drawings after it keep its state.
+        Dim inPart As Boolean = False
 
         ' Clears the hover text on every move.
         ToolTip1.SetToolTip(Me, "")
@@ -189,6 +193,7 @@ Partial Public Class x_frmMain
             For i = 0 To arDrawings.Length - 1
                 If Not arDrawings(i).region Is Nothing Then
                     If arDrawings(i).region.IsVisible(e.X, e.Y) And arDrawings(i).NestId = displayNestId Then
+                        inPart = True
                         boldPart = arDrawings(i).Filename
                         If Not arDrawings(i).MouseOver Then
                             arDrawings(i).MouseOver = True
@@ -204,12 +209,12 @@ Partial Public Class x_frmMain
                         toolTipFileName = arDrawings(i).Filename
                         toolTipQty = Convert.ToString(arDrawings(i).LabelQty)
                     Else
-                        boldPart = ""
+                        If Not inPart Then boldPart = ""
                         ' Leaving a part that was highlighted forces one repaint to remove the
                         ' highlight.
                         If arDrawings(i).MouseOver Then bRefreshOneTime = True
                         arDrawings(i).MouseOver = False
-                        bIn = False
+                        If Not inPart Then bIn = False
                         bFill = False
                     End If
                 End If
@@ -268,10 +273,6 @@ Partial Public Class x_frmMain
     End Sub
     Private Sub mnuFile_Open_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFile_Open.Click
 
-        ' Print history is cleared before the dialog opens, so it is lost even if the user
-        ' cancels.
-        PartPrintedDictionary.Clear()
-
         Dim fName As String
         Dim ILBLList As List(Of String)
 
@@ -299,6 +300,9 @@ Partial Public Class x_frmMain
                 MessageBox.Show("The file you selected is not supported by Touch-n-Print.", "Touch-n-Print", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 Exit Sub
             End If
+            ' Print history is cleared only once a job file is chosen, so a cancelled dialog or
+            ' an unsupported file keeps the job on screen clickable.
+            PartPrintedDictionary.Clear()
             fName = IO.Path.GetFileName(openFileDialog1.FileName)
 
             Me.Text = "Touch-n-Print  - " & fName

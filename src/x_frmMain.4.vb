@@ -149,6 +149,14 @@ Partial Public Class x_frmMain
                     topMargin = (CInt(topMargin + (Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4))))
                     e.Graphics.DrawString(arDrawings(indexToPrint).LabelInfo4, LabelFontRegular, Brushes.Black, leftMargin, topMargin)
                     topMargin = (CInt(topMargin + (Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4))))
+                    e.Graphics.DrawString(arDrawings(indexToPrint).LabelInfo5, LabelFontRegular, Brushes.Black, leftMargin, topMargin)
+                    topMargin = (CInt(topMargin + (Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4))))
+                    e.Graphics.DrawString(arDrawings(indexToPrint).LabelInfo6, LabelFontRegular, Brushes.Black, leftMargin, topMargin)
+                    topMargin = (CInt(topMargin + (Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4))))
+                    e.Graphics.DrawString(arDrawings(indexToPrint).LabelInfo7, LabelFontRegular, Brushes.Black, leftMargin, topMargin)
+                    topMargin = (CInt(topMargin + (Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4))))
+                    e.Graphics.DrawString(arDrawings(indexToPrint).LabelInfo8, LabelFontRegular, Brushes.Black, leftMargin, topMargin)
+                    topMargin = (CInt(topMargin + (Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4))))
                 End If
             End If
         Else
@@ -203,21 +211,25 @@ Partial Public Class x_frmMain
             Dim AspectRatio As Single = CSng(ScaledImageSize.Width / ScaledImageSize.Height)
 
             If mySettings.ImageLocation = "Bottom" Then
-                e.Graphics.DrawImage(Image.FromFile(arDrawings(indexToPrint).WMFFilePath), mySettings.WMFImageOffsetX, topMargin, Convert.ToSingle(halfLabelWidth * mySettings.ImageScale / 100), CSng(halfLabelWidth / AspectRatio * Convert.ToSingle(mySettings.ImageScale) / 100))
+                e.Graphics.DrawImage(imageSource, mySettings.WMFImageOffsetX, topMargin, Convert.ToSingle(halfLabelWidth * mySettings.ImageScale / 100), CSng(halfLabelWidth / AspectRatio * Convert.ToSingle(mySettings.ImageScale) / 100))
             Else
-                e.Graphics.DrawImage(Image.FromFile(arDrawings(indexToPrint).WMFFilePath), halfLabelWidth + mySettings.WMFImageOffsetX, 5, Convert.ToSingle(halfLabelWidth * mySettings.ImageScale / 100), CSng(halfLabelWidth / AspectRatio * Convert.ToSingle(mySettings.ImageScale) / 100))
+                e.Graphics.DrawImage(imageSource, halfLabelWidth + mySettings.WMFImageOffsetX, 5, Convert.ToSingle(halfLabelWidth * mySettings.ImageScale / 100), CSng(halfLabelWidth / AspectRatio * Convert.ToSingle(mySettings.ImageScale) / 100))
             End If
+            imageSource.Dispose()
         End If
 
         If mySettings.ShowPrinterNameLabel Then
             Dim ShowPrinterNameLabelFont As New Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.ShowPrinterNameFontSize))
             e.Graphics.DrawString(mySettings.Printer, ShowPrinterNameLabelFont, Brushes.Black, mySettings.ShowPrinterNameX, mySettings.ShowPrinterNameY)
+            ShowPrinterNameLabelFont.Dispose()
         End If
 
         If mySettings.ShowDateTimeLabel Then
             Dim ShowDateTimeFont As New Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.ShowDateTimeFontSize))
             e.Graphics.DrawString(Date.Now, ShowDateTimeFont, Brushes.Black, mySettings.ShowDateTimeX, mySettings.ShowDateTimeY)
+            ShowDateTimeFont.Dispose()
         End If
+        LabelFontRegular.Dispose()
 
     End Sub
 

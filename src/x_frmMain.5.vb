@@ -35,8 +35,7 @@ Partial Public Class x_frmMain
 
         If mIncludePartImage Then
             If IO.File.Exists(arDrawings(indexToPrint).WMFFilePath) Then
-                ' img only supplies the size; the image that is drawn is loaded again from the
-                ' file.
+                ' img supplies the size and is the image that is drawn.
                 Dim img As Image = Image.FromFile(arDrawings(indexToPrint).WMFFilePath)
 
                 If mySettings.ImageLocation = "Bottom" Then
@@ -44,14 +43,15 @@ Partial Public Class x_frmMain
                     ' applied, and the image starts below the last text line.
                     Dim imageDimensions As ImageDimensions = GetScaledImageSize(img, 75)
 
-                    e.Graphics.DrawImage(Image.FromFile(arDrawings(indexToPrint).WMFFilePath), 0 + mySettings.WMFImageOffsetX, yOffset, imageDimensions.Width * (mySettings.ImageScale / 100), imageDimensions.Height * (mySettings.ImageScale / 100))
+                    e.Graphics.DrawImage(img, 0 + mySettings.WMFImageOffsetX, yOffset, imageDimensions.Width * (mySettings.ImageScale / 100), imageDimensions.Height * (mySettings.ImageScale / 100))
                 Else
                     ' Otherwise the longer side is scaled to 100 and the image is right-aligned to
                     ' the page width at top 10, beside the text.
                     Dim imageDimensions As ImageDimensions = GetScaledImageSize(img, 100)
 
-                    e.Graphics.DrawImage(Image.FromFile(arDrawings(indexToPrint).WMFFilePath), e.PageBounds.Width - (imageDimensions.Width * mySettings.ImageScale / 100) + mySettings.WMFImageOffsetX, 10, imageDimensions.Width * (mySettings.ImageScale / 100), imageDimensions.Height * mySettings.ImageScale / 100)
+                    e.Graphics.DrawImage(img, e.PageBounds.Width - (imageDimensions.Width * mySettings.ImageScale / 100) + mySettings.WMFImageOffsetX, 10, imageDimensions.Width * (mySettings.ImageScale / 100), imageDimensions.Height * mySettings.ImageScale / 100)
                 End If
+                img.Dispose()
             End If
         End If
 
@@ -413,6 +413,7 @@ Partial Public Class x_frmMain
 	Private Sub PrintImage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 		Dim i As Image = Image.FromFile(imageFile)
 		e.Graphics.DrawImage(i, 0, 0)
+		i.Dispose()
 
 		If mySettings.ShowPrinterNameLabel Then
 			Dim printerFont As New System.Drawing.Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.ShowPrinterNameFontSize))

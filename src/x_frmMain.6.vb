@@ -88,87 +88,89 @@ Partial Public Class x_frmMain
     Private Sub OpenAndProcessVecFile(ByRef drawingsCntr As Single, ByRef ObjectToDraw As Single)
         Dim origxy As String
         Dim i As Integer
-        Dim srVEC As New StreamReader(arDrawings(drawingsCntr).Filename)
-        ' The first seven lines are skipped. The eighth holds the part origin VecX VecY, and the
-        ' ninth the first point of the first contour.
-        For i = 0 To (6)
-            srVEC.ReadLine()
-        Next
-        origxy = srVEC.ReadLine
-        arDrawings(drawingsCntr).VecX = CSng(Convert.ToDouble(origxy.Split(" ")(0)))
-        arDrawings(drawingsCntr).VecY = CSng(Convert.ToDouble(origxy.Split(" ")(1)))
-
-        Dim tmpfilex1y1() As String = srVEC.ReadLine.Split(" ")
-        x1 = CSng(Convert.ToDouble(tmpfilex1y1(0)))
-        y1 = CSng(Convert.ToDouble(tmpfilex1y1(1)))
-
-        ' A start point with only two fields begins with a line. Otherwise the fourth field is the
-        ' bulge and the first segment is an arc.
-        If tmpfilex1y1.Length = 2 Then
-            ObjectToDraw = 0
-        Else
-            bulge1 = Convert.ToDouble(tmpfilex1y1(3))
-            ObjectToDraw = 1
-        End If
-        path = New GraphicsPath
-        While Not srVEC.EndOfStream
+        Using srVEC As New StreamReader(arDrawings(drawingsCntr).Filename)
+            ' The first seven lines are skipped. The eighth holds the part origin VecX VecY, and the
+            ' ninth the first point of the first contour.
+            For i = 0 To (6)
+                srVEC.ReadLine()
+            Next
             origxy = srVEC.ReadLine
-            Dim vsplitData() As String = origxy.Split(" ")
+            arDrawings(drawingsCntr).VecX = CSng(Convert.ToDouble(origxy.Split(" ")(0)))
+            arDrawings(drawingsCntr).VecY = CSng(Convert.ToDouble(origxy.Split(" ")(1)))
 
-            If origxy.Substring(0, 1) = "@" Then
+            Dim tmpfilex1y1() As String = srVEC.ReadLine.Split(" ")
+            x1 = CSng(Convert.ToDouble(tmpfilex1y1(0)))
+            y1 = CSng(Convert.ToDouble(tmpfilex1y1(1)))
 
-                path.CloseFigure()
-
-                origxy = srVEC.ReadLine
-                tmpfilex1y1 = origxy.Split(" ")
-                x1 = CSng(Convert.ToDouble(tmpfilex1y1(0)))
-                y1 = CSng(Convert.ToDouble(tmpfilex1y1(1)))
-
-                If tmpfilex1y1.Length = 2 Then
-                    ObjectToDraw = 0
-                Else
-                    bulge1 = Convert.ToDouble(tmpfilex1y1(3))
-                    ObjectToDraw = 1
-                End If
-
-                bFirstPathOfVEC = False
+            ' A start point with only two fields begins with a line. Otherwise the fourth field is the
+            ' bulge and the first segment is an arc.
+            If tmpfilex1y1.Length = 2 Then
+                ObjectToDraw = 0
             Else
-                x2 = CSng(Convert.ToDouble(vsplitData(0)))
-                y2 = CSng(Convert.ToDouble(vsplitData(1)))
-                Dim lineLength As Double = System.Math.Sqrt(System.Math.Pow(y2 - y1, 2) + System.Math.Pow(x2 - x1, 2))
+                bulge1 = Convert.ToDouble(tmpfilex1y1(3))
+                ObjectToDraw = 1
+            End If
+            path = New GraphicsPath
+            While Not srVEC.EndOfStream
+                origxy = srVEC.ReadLine
+                Dim vsplitData() As String = origxy.Split(" ")
 
-                Try
-                    ' A segment shorter than 0.001 is drawn as a line even when flagged as an arc,
-                    ' so a near-zero chord never reaches DrawArc. DrawLine and DrawArc take no
-                    ' arguments, so x1, y1, x2, y2 and bulge1 must describe this segment before
-                    ' the call.
-                    If (ObjectToDraw = 0 Or (lineLength < Math.Abs(0.001))) Then
-                        ' If it's a line or if line length is less than 0.001
-                        ' Then draw line 
-                        DrawLine()
-                    ElseIf ObjectToDraw = 1 Then
-                        ' Draw the arc if object type was an arc
-                        DrawArc()
+                If origxy.Substring(0, 1) = "@" Then
+
+                    path.CloseFigure()
+
+                    origxy = srVEC.ReadLine
+                    ' An "@" on the last line closes the last contour.
+                    If origxy Is Nothing Then Exit While
+                    tmpfilex1y1 = origxy.Split(" ")
+                    x1 = CSng(Convert.ToDouble(tmpfilex1y1(0)))
+                    y1 = CSng(Convert.ToDouble(tmpfilex1y1(1)))
+
+                    If tmpfilex1y1.Length = 2 Then
+                        ObjectToDraw = 0
+                    Else
+                        bulge1 = Convert.ToDouble(tmpfilex1y1(3))
+                        ObjectToDraw = 1
                     End If
 
-                Catch ex As Exception
-
-                End Try
-                ' The end point becomes the start of the next segment.
-                x1 = x2
-                y1 = y2
-
-                ' The flag set from this point applies to the segment that starts here. A point
-                ' with four fields carries its bulge in the fourth, so the next segment is an arc.
-                If vsplitData.Length = 4 Then
-                    bulge1 = Convert.ToDouble(vsplitData(3))
-                    ObjectToDraw = 1
+                    bFirstPathOfVEC = False
                 Else
-                    ObjectToDraw = 0
+                    x2 = CSng(Convert.ToDouble(vsplitData(0)))
+                    y2 = CSng(Convert.ToDouble(vsplitData(1)))
+                    Dim lineLength As Double = System.Math.Sqrt(System.Math.Pow(y2 - y1, 2) + System.Math.Pow(x2 - x1, 2))
+
+                    Try
+                        ' A segment shorter than 0.001 is drawn as a line even when flagged as an arc,
+                        ' so a near-zero chord never reaches DrawArc. DrawLine and DrawArc take no
+                        ' arguments, so x1, y1, x2, y2 and bulge1 must describe this segment before
+                        ' the call.
+                        If (ObjectToDraw = 0 Or (lineLength < Math.Abs(0.001))) Then
+                            ' If it's a line or if line length is less than 0.001
+                            ' Then draw line 
+                            DrawLine()
+                        ElseIf ObjectToDraw = 1 Then
+                            ' Draw the arc if object type was an arc
+                            DrawArc()
+                        End If
+
+                    Catch ex As Exception
+
+                    End Try
+                    ' The end point becomes the start of the next segment.
+                    x1 = x2
+                    y1 = y2
+
+                    ' The flag set from this point applies to the segment that starts here. A point
+                    ' with four fields carries its bulge in the fourth, so the next segment is an arc.
+                    If vsplitData.Length = 4 Then
+                        bulge1 = Convert.ToDouble(vsplitData(3))
+                        ObjectToDraw = 1
+                    Else
+                        ObjectToDraw = 0
+                    End If
                 End If
-            End If
-        End While
-        srVEC.Close()
+            End While
+        End Using
     End Sub
 
     Private Sub Process_ILBL_File()
@@ -177,6 +179,7 @@ Partial Public Class x_frmMain
         Dim srILBLR As New StreamReader(filename)
         line = srILBLR.ReadLine
         lineData = line.Split("\")
+        srILBLR.Close()
     End Sub
 
     Private Sub Process_TNP_File()
@@ -521,7 +524,7 @@ Partial Public Class x_frmMain
         messageBoxVB = MessageBox.Show("Would you like to print 1 label for each distinct part in the current job?",
                                        "Important Question",
                                        MessageBoxButtons.YesNo)
-        If messageBoxVB = Windows.Forms.DialogResult.Yes Then
+        If messageBoxVB = Windows.Forms.DialogResult.Yes AndAlso arDrawings.Length > 0 Then
             ' Grab all file names in the same directory as the drawings
             Dim filePath As String = IO.Path.GetDirectoryName(arDrawings(0).WMFFilePath)
             Dim fileNames As String() = IO.Directory.GetFiles(filePath)
@@ -742,9 +745,9 @@ Partial Public Class x_frmMain
         For Each symFile As String In mMatCodes
             Dim xmlSerializer As New XmlSerializer(GetType(GeometricInsertionResults))
             Dim symResults As GeometricInsertionResults
-            ' A file that cannot be read or deserialized is left out. The returned list can then
-            ' be shorter than mMatCodes, and its positions no longer line up with the material
-            ' codes.
+            ' A file that cannot be read or deserialized leaves Nothing in its place, so the list
+            ' still lines up with mMatCodes, and a sheet of that material makes BuildNewNest
+            ' throw, which sends DisplayNest to the legacy files.
             Try
                 Using reader As TextReader = New StreamReader(mstrAnestTaskPath & "\" & symFile & "_sym.xml")
                     symResults = CType(xmlSerializer.Deserialize(reader), GeometricInsertionResults)
@@ -767,7 +770,7 @@ Partial Public Class x_frmMain
                 symList.Add(symResults)
 
             Catch ex As Exception
-
+                symList.Add(Nothing)
             End Try
 
         Next

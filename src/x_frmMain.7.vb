@@ -39,6 +39,7 @@ Partial Public Class x_frmMain
             ' The width only grows from the current DropDownWidth, never shrinks.
             If width < newWidth Then width = newWidth
         Next
+        g.Dispose()
 
         ' Set the DropDownWidth.
         senderComboBox.DropDownWidth = width

@@ -81,7 +81,7 @@ Partial Public Class x_frmMain
 
     'source: https://www.codeproject.com/Tips/1119279/Getting-the-Default-Printer-in-VB
     <DllImport("winspool.drv", EntryPoint:="GetDefaultPrinter")>
-    Public Shared Function GetDefaultPrinter(ByVal pszBuffer As StringBuilder, ByVal size As Integer) As Boolean : End Function
+    Public Shared Function GetDefaultPrinter(ByVal pszBuffer As StringBuilder, ByRef size As Integer) As Boolean : End Function
 
 #End Region
 

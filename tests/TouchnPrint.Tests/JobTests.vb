@@ -55,19 +55,23 @@ Public Class JobTests
              End Sub)
     End Sub
 
+    ''' <summary>Other files are refused; a refused or cancelled File > Open keeps the job on
+    ''' screen and its parts print.</summary>
     <Fact>
     Public Sub FileOpenRefusesOtherFiles()
         OnUi(Sub()
-                 Dim form As New x_frmMain
-                 form.Show()
+                 Dim form = ShowJob(Values("stubs/sample/xml.ilbl"))
                  Dim said = OpenFile(form, "stubs/sample/labels.txt", DialogResult.OK)
                  Assert.Equal("The file you selected is not supported by Touch-n-Print.", said(1))
-                 Assert.Equal("0 of 0 nests", DirectCast(Member(form, "NestIndexLabel"), Label).Text)
+                 Answering(Sub() ClickMenu(form, "mnuFile_Open"), DialogResult.Cancel)
+                 Assert.Equal("1: of 3 nests", DirectCast(Member(form, "NestIndexLabel"), Label).Text)
+                 Assert.Single(Printed(Sub() ClickPart(form, 0)))
              End Sub)
     End Sub
 
     ''' <summary>The XML job builds from the _sym.xml files alone, falls back to the legacy files
-    ''' when those are missing, and shows the same sheets as the legacy job.</summary>
+    ''' when those are missing, and shows the same sheets as the legacy job; so does a job whose
+    ''' VEC files close their last contour with "@".</summary>
     <Fact>
     Public Sub XmlAndLegacyJobsShowTheSameSheets()
         OnUi(Sub()
@@ -75,8 +79,14 @@ Public Class JobTests
                  xmlOnly(0) = TaskFolderWith("*_sym.xml")
                  Dim symOnly = Values("stubs/sample/xml.ilbl")
                  symOnly(0) = TaskFolderWith("*.sym")
+                 Dim closedParts = Values("stubs/sample/xml.ilbl")
+                 closedParts(1) = Path.Combine(Path.GetTempPath(), "tnp-parts-closed")
+                 Directory.CreateDirectory(closedParts(1))
+                 For Each f As String In Directory.GetFiles(Path.Combine(Root, "stubs/sample/parts"))
+                     File.WriteAllText(Path.Combine(closedParts(1), Path.GetFileName(f)), File.ReadAllText(f).TrimEnd() & vbLf & "@" & vbLf)
+                 Next
                  Dim shown As New List(Of String)
-                 For Each vals In {Values("stubs/sample/legacy.ilbl"), xmlOnly, symOnly}
+                 For Each vals In {Values("stubs/sample/legacy.ilbl"), xmlOnly, symOnly, closedParts}
                      Dim form = ShowJob(vals)
                      Dim nests = DirectCast(Member(form, "nestArr"), x_frmMain.Nest())
                      shown.Add(String.Join(";", Drawings(form).Select(Function(d) d.NestId & " " & d.Path.GetBounds().ToString() & " " & nests(CInt(d.NestId)).materialXDIM & "x" & nests(CInt(d.NestId)).materialYDIM)))
@@ -84,6 +94,7 @@ Public Class JobTests
                  Next
                  Assert.Equal(shown(0), shown(1))
                  Assert.Equal(shown(0), shown(2))
+                 Assert.Equal(shown(0), shown(3))
                  Assert.Contains("3 {X=16,Y=6,Width=12,Height=24} 48x96", shown(0))
              End Sub)
     End Sub

@@ -61,12 +61,14 @@ Public Class PrintTests
              End Sub)
     End Sub
 
-    ''' <summary>The standard label in its layouts: lines a row, pairs a row, or without prefixes
-    ''' and label info 5-8; the part image at the right or the bottom; printer name and date.</summary>
+    ''' <summary>The standard label in its layouts: lines a row or pairs a row, with or without
+    ''' prefixes and label info 5-8; the part image at the right or the bottom; printer name and
+    ''' date.</summary>
     <Theory>
     <InlineData(True, True, True, "Right", "PART: PARTA|QTY: 3|NEST ID: 1|MATERIAL# Birch Ply 18|LABEL1: Job 1001 +LABEL2: Cabinet 1|LABEL7: Bin 4 +LABEL8: Cart 2")>
     <InlineData(True, True, False, "Bottom", "DESC: Side panel|LABEL5: Kitchen|LABEL8: Cart 2")>
     <InlineData(False, False, False, "Right", "PARTA|Side panel|3|1|Birch Ply 18|Job 1001|Grain long")>
+    <InlineData(False, True, False, "Bottom", "PARTA|Side panel|Job 1001|Grain long|Kitchen|Row 1|Bin 4|Cart 2")>
     Public Sub TheStandardLabelFollowsItsLayout(prefixes As Boolean, info58 As Boolean, horizontal As Boolean, imageAt As String, lines As String)
         OnUi(Sub()
                  Dim form = ShowSample()

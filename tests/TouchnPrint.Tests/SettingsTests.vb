@@ -28,8 +28,8 @@ Public Class SettingsTests
                                   End Sub)
                  Assert.Contains("PDF", printers.Split(","c))
                  Dim saved As New clsSettings
-                 Assert.Equal({"PDF", "5", "2.5", "2", "Bottom", "False", "True", "3"},
-                              {saved.Printer, saved.LabelWidth.ToString(), saved.LabelHeight.ToString(), saved.LabelsToPrint, saved.ImageLocation, saved.ShowPartPrefixes.ToString(), saved.EnableLabelMultiplier.ToString(), saved.LabelMultiplier.ToString()})
+                 Assert.Equal({"PDF", "5", "2.5", "2", "Bottom", "False", "True", "3", "False", "36"},
+                              {saved.Printer, saved.LabelWidth.ToString(), saved.LabelHeight.ToString(), saved.LabelsToPrint, saved.ImageLocation, saved.ShowPartPrefixes.ToString(), saved.EnableLabelMultiplier.ToString(), saved.LabelMultiplier.ToString(), saved.EnableDoubleDown.ToString(), saved.DoubleDownThreshold.ToString()})
              End Sub)
     End Sub
 
@@ -69,12 +69,18 @@ Public Class SettingsTests
              End Sub)
     End Sub
 
+    ''' <summary>The preview draws the sample label with the date line in a font size with a
+    ''' decimal, which the size box takes when typed, dropping what makes no number.</summary>
     <Fact>
     Public Sub PrintPreviewShowsTheSampleLabel()
         OnUi(Sub()
                  Dim form As New x_frmMain
                  Dim pages As Integer = -1
+                 Dim dateSize As String = Nothing
                  InSettings(form, Sub(dialog)
+                                      Member(dialog, "CheckBoxDateTime").Checked = True
+                                      Member(dialog, "txtDateFS").Text = "12.5."
+                                      dateSize = Member(dialog, "txtDateFS").Text
                                       Answering(Sub() Member(dialog, "Button2").PerformClick(),
                                                 New Action(Of Form)(Sub(preview)
                                                                         Dim control = DirectCast(preview, PrintPreviewDialog).PrintPreviewControl
@@ -84,6 +90,7 @@ Public Class SettingsTests
                                                                     End Sub))
                                       Member(dialog, "btnCancel").PerformClick()
                                   End Sub)
+                 Assert.Equal("12.5", dateSize)
                  Assert.Equal(1, pages)
              End Sub)
     End Sub

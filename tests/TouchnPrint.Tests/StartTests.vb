@@ -36,10 +36,11 @@ Public Class StartTests
                                                        Mouse(form, "MouseClick", New Point(200, 150))
                                                        ClickMenu(form, "button1")
                                                        ClickMenu(form, "PrintSheetToolStripMenuItem")
-                                                   End Sub, DialogResult.Yes)
+                                                       ClickMenu(form, "Print1LabelPerPartToolStripMenuItem")
+                                                   End Sub, DialogResult.Yes, DialogResult.Yes)
                               End Sub)
                  Assert.Equal("&File,Print,Help,About", menus)
-                 Assert.Equal({"Would you like to print all the labels on the current page?"}, said)
+                 Assert.Equal({"Would you like to print all the labels on the current page?", "Would you like to print 1 label for each distinct part in the current job?"}, said)
                  Assert.True(Directory.Exists(TouchnPrint.Program.tnpDataLocation))
              End Sub)
     End Sub
