@@ -411,7 +411,7 @@ Public Class frmSettings
             If Single.TryParse(sNewText, size) AndAlso size < 100 And size > 0 Then
                 ' This is written straight into Settings.FontSize as the user types. It is also
                 ' written when LoadData assigns txtDateFS.Text.
-                Settings.FontSize = Convert.ToSingle(sNewText)
+                Settings.FontSize = size
                 txtDateFS.Text = sNewText
             Else
                 txtDateFS.Text = sNewText.Remove(sNewText.Length - 1, 1)
