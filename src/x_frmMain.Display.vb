@@ -586,11 +586,11 @@ Partial Public Class x_frmMain
         myPen.Dispose()
         highlightPen.Dispose()
     End Sub
-    Private Function DrawRotationArrow(ByVal graphx As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal fontSize As Integer, ByVal rotationAngle As Integer, wasClicked As Boolean)
-        Dim rect As New Rectangle(x, y, fontSize, fontSize)
+    Private Sub DrawRotationArrow(ByVal graphx As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal size As Integer, ByVal rotationAngle As Integer, wasClicked As Boolean)
+        Dim rect As New Rectangle(x, y, size, size)
 
         RotateRectangle(graphx, rect, rotationAngle, wasClicked)
-    End Function
+    End Sub
 
 #End Region
 

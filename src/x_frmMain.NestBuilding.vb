@@ -269,7 +269,7 @@ Partial Public Class x_frmMain
     ''' copies the drawing just before and derives a new NestId. drawingsCntr and cnt each go up by
     ''' one per call, and arDrawings must already have room at the new index.
     ''' </summary>
-    Private Function Process_For_Loop_Advance_Labels(ByRef drawingsCntr As Integer, ByRef cnt As Integer, ByVal LabelLinesToSkip As Integer, ByVal nestId As Integer, ByRef labelLineData() As String) As Integer
+    Private Sub Process_For_Loop_Advance_Labels(ByRef drawingsCntr As Integer, ByRef cnt As Integer, ByVal LabelLinesToSkip As Integer, ByVal nestId As Integer, ByRef labelLineData() As String)
         If mShowRepeatedNests = False OrElse arDrawings(drawingsCntr).LabelMultiplier > 1 Then
             labelLine = srLabelFile.ReadLine
         ElseIf mShowRepeatedNests = True Then
@@ -377,8 +377,8 @@ Partial Public Class x_frmMain
             End If
         End If
 
-    End Function
-    Private Function Process_LabelMultiplier_Inside_Loop(ByRef drawingsCntr As Integer, ByRef prevNestID As Integer) As Integer
+    End Sub
+    Private Sub Process_LabelMultiplier_Inside_Loop(ByRef drawingsCntr As Integer, ByRef prevNestID As Integer)
         labelLine = srLabelFile.ReadLine()
         drawingsCntr = drawingsCntr + 1
         PartPrintedDictionary.Add(drawingsCntr, False)
@@ -446,14 +446,14 @@ Partial Public Class x_frmMain
                 labels.RemoveAt(0)
             End If
         End If
-    End Function
-    Private Function Process_LabelMultiplier_Outside_Loop(ByRef thisSheetsToRun As Integer, ByRef drawingsCntr As Integer, prevNestId As Integer) As Integer
+    End Sub
+    Private Sub Process_LabelMultiplier_Outside_Loop(ByRef thisSheetsToRun As Integer, ByRef drawingsCntr As Integer, prevNestId As Integer)
         ' Appends thisSheetsToRun drawings, one per call. A count of zero or less appends none.
         ' The counter is the form's field i, which Process_LabelMultiplier_Inside_Loop reads.
         For i = 0 To (thisSheetsToRun - 1)
             Process_LabelMultiplier_Inside_Loop(drawingsCntr, prevNestId)
         Next i
-    End Function
+    End Sub
 
     Private Sub PrintSheetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintSheetToolStripMenuItem.Click
         Dim messageBoxVB As DialogResult

@@ -514,7 +514,7 @@ Partial Public Class x_frmMain
 	''' changed here.
 	''' </summary>
 	Private Sub DrawArc()
-		Dim A() As Double
+		Dim centerPoint() As Double = Nothing
 		Dim alphato As Double
 		Dim DrawingArc As New GraphicsPath
 
@@ -523,10 +523,10 @@ Partial Public Class x_frmMain
 		Dim alphafrom As Double
 		Dim alphadiff As Double
 
-		NewBulge(pt1, pt2, bulge1, alphafrom, alphato, A, alphadiff)
+		NewBulge(pt1, pt2, bulge1, alphafrom, alphato, centerPoint, alphadiff)
 		' AddArc takes the square that bounds the circle, with the centre minus R as its corner
 		' and 2R as its side, and angles in degrees measured clockwise.
-		DrawingArc.AddArc(CSng(System.Math.Round(A(0) - R, 4)), CSng(System.Math.Round(A(1) - R, 4)), CSng(System.Math.Round(R * 2, 4)), CSng(System.Math.Round(R * 2, 4)), CSng(System.Math.Round(alphafrom, 4)), CSng(System.Math.Round(alphadiff, 4)))
+		DrawingArc.AddArc(CSng(System.Math.Round(centerPoint(0) - R, 4)), CSng(System.Math.Round(centerPoint(1) - R, 4)), CSng(System.Math.Round(R * 2, 4)), CSng(System.Math.Round(R * 2, 4)), CSng(System.Math.Round(alphafrom, 4)), CSng(System.Math.Round(alphadiff, 4)))
 
 		' Connect True joins the arc to the last point already in path.
 		path.AddPath(DrawingArc, True)
@@ -564,15 +564,16 @@ Partial Public Class x_frmMain
 
 	''' <summary>
 	''' The arc from pt1 to pt2 with this bulge, the tangent of a quarter of its included angle
-	''' (positive runs counter-clockwise): sets the radius R and gives the centre A, the angles in
-	''' degrees at pt1 (alphafrom) and at the arc's end (alphato), and the signed sweep alphadiff.
+	''' (positive runs counter-clockwise): sets the radius R and gives the centre centerPoint, the
+	''' angles in degrees at pt1 (alphafrom) and at the arc's end (alphato), and the signed sweep
+	''' alphadiff.
 	''' </summary>
-	Private Sub NewBulge(ByVal pt1() As Double, ByVal pt2() As Double, ByVal bulge As Double, ByRef alphafrom As Double, ByRef alphato As Double, ByRef A() As Double, ByRef alphadiff As Double)
+	Private Sub NewBulge(ByVal pt1() As Double, ByVal pt2() As Double, ByVal bulge As Double, ByRef alphafrom As Double, ByRef alphato As Double, ByRef centerPoint() As Double, ByRef alphadiff As Double)
 		Dim chord As Double = System.Math.Sqrt((pt2(0) - pt1(0)) ^ 2 + (pt2(1) - pt1(1)) ^ 2)
 		R = CSng(chord * (1 + bulge * bulge) / (4 * System.Math.Abs(bulge)))
 		Dim center As CenterOfCircle = CalculateTheCenter(pt1(0), pt1(1), pt2(0), pt2(1), R, bulge)
-		A = New Double() {center.x, center.y}
-		alphafrom = System.Math.Atan2(pt1(1) - A(1), pt1(0) - A(0)) * 180 / System.Math.PI
+		centerPoint = New Double() {center.x, center.y}
+		alphafrom = System.Math.Atan2(pt1(1) - centerPoint(1), pt1(0) - centerPoint(0)) * 180 / System.Math.PI
 		alphadiff = 4 * System.Math.Atan(bulge) * 180 / System.Math.PI
 		alphato = alphafrom + alphadiff
 	End Sub
@@ -583,11 +584,11 @@ Partial Public Class x_frmMain
 	''' counter-clockwise: start to end for a positive bulge, end to start for a negative one.
 	''' </summary>
 	Private Sub Bulge2IJ(ByVal bulge As Double)
-		Dim A() As Double = Nothing
+		Dim centerPoint() As Double = Nothing
 		Dim startAngle, endAngle, sweep As Double
-		NewBulge(New Double() {x1, y1}, New Double() {x2, y2}, bulge, startAngle, endAngle, A, sweep)
-		i = A(0) - x1
-		j = A(1) - y1
+		NewBulge(New Double() {x1, y1}, New Double() {x2, y2}, bulge, startAngle, endAngle, centerPoint, sweep)
+		i = centerPoint(0) - x1
+		j = centerPoint(1) - y1
 		startAngle = (startAngle Mod 360 + 360) Mod 360
 		endAngle = (endAngle Mod 360 + 360) Mod 360
 		If bulge > 0 Then
