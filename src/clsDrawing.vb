@@ -196,8 +196,8 @@ Public Class clsDrawing
         Get
             Return dblRotAngle
         End Get
-        Set(ByVal Teger As Single)
-            dblRotAngle = Teger
+        Set(ByVal Value As Single)
+            dblRotAngle = Value
         End Set
     End Property
 

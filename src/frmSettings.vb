@@ -791,7 +791,7 @@ Public Class frmSettings
 
         Dim imageURL As String = labelImagePath
 
-        Dim sScale As Single
+        Dim aspectRatio As Single
         Dim scaledSize As ImageDimensions
 
         ' The sample image is drawn only if the file at labelImagePath exists. Otherwise the label
@@ -799,19 +799,19 @@ Public Class frmSettings
         If System.IO.File.Exists(imageURL) Then
             Dim img As Image = Image.FromFile(imageURL)
 
-            ' Only the aspect ratio is used here. sScale is width over height of the image fitted
-            ' to 100 units: a 400 by 200 image gives 100 by 50 and sScale 2.
+            ' Only the aspect ratio is used here: width over height of the image fitted to 100
+            ' units. A 400 by 200 image gives 100 by 50 and aspectRatio 2.
             scaledSize = Me.GetScaledImageSize(img, 100)
-            sScale = scaledSize.Width / scaledSize.Height
+            aspectRatio = scaledSize.Width / scaledSize.Height
 
             ' The image is half the page width times ImageScale percent, and its height follows
-            ' from the aspect ratio. On a 300 wide page at 100% with sScale 2, it is drawn 150 by
+            ' from the aspect ratio. On a 300 wide page at 100% with aspect ratio 2, it is drawn 150 by
             ' 75. "Bottom" places it after the text at x = WMFImageOffsetX. Any other location
             ' places it at half the page width plus the offset, 5 from the top.
             If Settings.ImageLocation = "Bottom" Then
-                e.Graphics.DrawImage(img, Settings.WMFImageOffsetX, imageStartPoint.Y, CSng(e.PageBounds.Width * 0.5 * Settings.ImageScale / 100), CSng(e.PageBounds.Width * 0.5 / sScale * Settings.ImageScale / 100))
+                e.Graphics.DrawImage(img, Settings.WMFImageOffsetX, imageStartPoint.Y, CSng(e.PageBounds.Width * 0.5 * Settings.ImageScale / 100), CSng(e.PageBounds.Width * 0.5 / aspectRatio * Settings.ImageScale / 100))
             Else
-                e.Graphics.DrawImage(img, CSng(e.PageBounds.Width * 0.5 + Settings.WMFImageOffsetX), 5, CSng(e.PageBounds.Width * 0.5 * Settings.ImageScale / 100), CSng(e.PageBounds.Width * 0.5 / sScale * Settings.ImageScale / 100))
+                e.Graphics.DrawImage(img, CSng(e.PageBounds.Width * 0.5 + Settings.WMFImageOffsetX), 5, CSng(e.PageBounds.Width * 0.5 * Settings.ImageScale / 100), CSng(e.PageBounds.Width * 0.5 / aspectRatio * Settings.ImageScale / 100))
             End If
             img.Dispose()
         End If

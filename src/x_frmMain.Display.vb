@@ -172,7 +172,7 @@ Partial Public Class x_frmMain
             rcimLabeling = vals(7)
         End If
 
-        ' These locals shadow the fields of the same name and are copied into them at 192 and 193.
+        ' These locals shadow the fields of the same name and are copied into them below.
         Dim rcimVersion As String = ""
 
         If vals.Count > 8 Then
@@ -342,17 +342,17 @@ Partial Public Class x_frmMain
         End If
         Dim idx As Integer
         Dim graphx_Transform As Drawing2D.Matrix
-        Dim testTransform As Drawing2D.Matrix
+        Dim textTransform As Drawing2D.Matrix
         Dim myPen = New Pen(Color.SlateGray, 1)
         Dim highlightPen = New Pen(Color.SlateGray, 2)
         ' The matrix flips Y and moves the origin to 80 pixels above the client bottom, so model
         ' coordinates with Y up land on screen with Y down. With a client height of 700, model y =
         ' 0 draws on row 620 and model y = 10 on row 610.
         graphx_Transform = New Drawing2D.Matrix(1, 0, 0, -1, 0, Me.ClientSize.Height - 80)
-        testTransform = New Drawing2D.Matrix(1, 0, 0, -1, 0, Me.ClientSize.Height - 80)
+        textTransform = New Drawing2D.Matrix(1, 0, 0, -1, 0, Me.ClientSize.Height - 80)
         Call ComputeScaleFactor(Me.displayNestId)
         ' Matrix.Scale prepends by default, so points are scaled first and then flipped.
-        ' testTransform gets no scale because the text anchor at 500 is already multiplied by
+        ' textTransform gets no scale because the text anchor below is already multiplied by
         ' scaleFactor.
         graphx_Transform.Scale(scaleFactor, scaleFactor)
         ' Only drawings whose NestId matches the displayed nest are drawn and given a hit region.
@@ -550,10 +550,10 @@ Partial Public Class x_frmMain
                 scaledGraphics.Reset()
 
                 ' The "-" string is laid out at the part's symbol position in scaled model units.
-                ' After testTransform flips it, its last point serves as the screen anchor for the
+                ' After textTransform flips it, its last point serves as the screen anchor for the
                 ' rotation arrow and the nest id.
                 scaledGraphics.AddString("-", System.Drawing.FontFamily.GenericSansSerif, Convert.ToInt16(1), mySettings.DisplayFontSize, New System.Drawing.PointF(CSng((arDrawings(idx).SymX + arDrawings(idx).PartCenterX - arDrawings(idx).VecX) * scaleFactor), CSng((-arDrawings(idx).VecY + arDrawings(idx).SymY + arDrawings(idx).PartCenterY) * scaleFactor)), System.Drawing.StringFormat.GenericDefault)
-                scaledGraphics.Transform(testTransform) 'is at the last point from transform
+                scaledGraphics.Transform(textTransform) 'is at the last point from transform
                 Dim lastPoint1 As System.Drawing.PointF = scaledGraphics.GetLastPoint
 
                 scaledGraphics.Reset()
@@ -581,7 +581,7 @@ Partial Public Class x_frmMain
         ' 240 box.
         graphx.DrawRectangle(highlightPen, 0, CSng(Me.ClientSize.Height - 80 - nestArr(displayNestId).materialXDIM * scaleFactor), CSng(nestArr(displayNestId).materialYDIM * scaleFactor), CSng(nestArr(displayNestId).materialXDIM * scaleFactor))
         graphx_Transform.Dispose()
-        testTransform.Dispose()
+        textTransform.Dispose()
         scaledGraphics.Dispose()
         myPen.Dispose()
         highlightPen.Dispose()

@@ -21,7 +21,7 @@ Partial Public Class x_frmMain
         Dim x As Double
         Dim y As Double
     End Structure
-    Private Sub ComboBox1_DropDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboNests.DropDown
+    Private Sub cboNests_DropDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboNests.DropDown
         'Resize the width of the dropdown to fit the content for all combo boxes in the form. Do not use this if using ti to select size, creates issues. Use cboSizes_SelectedIndexChanged instead.
         Dim senderComboBox As ComboBox = DirectCast(sender, ComboBox)
         ' Save the old drop down width in a variable.

@@ -86,7 +86,7 @@ Partial Public Class x_frmMain
     ''' contour, and the line after it starts the next one.
     ''' </summary>
     Private Sub OpenAndProcessVecFile(ByRef drawingsCntr As Single, ByRef ObjectToDraw As Single)
-        Dim origxy As String
+        Dim vecLine As String
         Dim i As Integer
         Using srVEC As New StreamReader(arDrawings(drawingsCntr).Filename)
             ' The first seven lines are skipped. The eighth holds the part origin VecX VecY, and the
@@ -94,42 +94,42 @@ Partial Public Class x_frmMain
             For i = 0 To (6)
                 srVEC.ReadLine()
             Next
-            origxy = srVEC.ReadLine
-            arDrawings(drawingsCntr).VecX = CSng(Convert.ToDouble(origxy.Split(" ")(0)))
-            arDrawings(drawingsCntr).VecY = CSng(Convert.ToDouble(origxy.Split(" ")(1)))
+            vecLine = srVEC.ReadLine
+            arDrawings(drawingsCntr).VecX = CSng(Convert.ToDouble(vecLine.Split(" ")(0)))
+            arDrawings(drawingsCntr).VecY = CSng(Convert.ToDouble(vecLine.Split(" ")(1)))
 
-            Dim tmpfilex1y1() As String = srVEC.ReadLine.Split(" ")
-            x1 = CSng(Convert.ToDouble(tmpfilex1y1(0)))
-            y1 = CSng(Convert.ToDouble(tmpfilex1y1(1)))
+            Dim startPointData() As String = srVEC.ReadLine.Split(" ")
+            x1 = CSng(Convert.ToDouble(startPointData(0)))
+            y1 = CSng(Convert.ToDouble(startPointData(1)))
 
             ' A start point with only two fields begins with a line. Otherwise the fourth field is the
             ' bulge and the first segment is an arc.
-            If tmpfilex1y1.Length = 2 Then
+            If startPointData.Length = 2 Then
                 ObjectToDraw = 0
             Else
-                bulge1 = Convert.ToDouble(tmpfilex1y1(3))
+                bulge1 = Convert.ToDouble(startPointData(3))
                 ObjectToDraw = 1
             End If
             path = New GraphicsPath
             While Not srVEC.EndOfStream
-                origxy = srVEC.ReadLine
-                Dim vsplitData() As String = origxy.Split(" ")
+                vecLine = srVEC.ReadLine
+                Dim vsplitData() As String = vecLine.Split(" ")
 
-                If origxy.Substring(0, 1) = "@" Then
+                If vecLine.Substring(0, 1) = "@" Then
 
                     path.CloseFigure()
 
-                    origxy = srVEC.ReadLine
+                    vecLine = srVEC.ReadLine
                     ' An "@" on the last line closes the last contour.
-                    If origxy Is Nothing Then Exit While
-                    tmpfilex1y1 = origxy.Split(" ")
-                    x1 = CSng(Convert.ToDouble(tmpfilex1y1(0)))
-                    y1 = CSng(Convert.ToDouble(tmpfilex1y1(1)))
+                    If vecLine Is Nothing Then Exit While
+                    startPointData = vecLine.Split(" ")
+                    x1 = CSng(Convert.ToDouble(startPointData(0)))
+                    y1 = CSng(Convert.ToDouble(startPointData(1)))
 
-                    If tmpfilex1y1.Length = 2 Then
+                    If startPointData.Length = 2 Then
                         ObjectToDraw = 0
                     Else
-                        bulge1 = Convert.ToDouble(tmpfilex1y1(3))
+                        bulge1 = Convert.ToDouble(startPointData(3))
                         ObjectToDraw = 1
                     End If
 
@@ -356,14 +356,14 @@ Partial Public Class x_frmMain
             arDrawings(drawingsCntr).LabelInfo7 = arDrawings(drawingsCntr - 1).LabelInfo7
             arDrawings(drawingsCntr).LabelInfo8 = arDrawings(drawingsCntr - 1).LabelInfo8
             arDrawings(drawingsCntr).LabelMultiplier = arDrawings(drawingsCntr - 1).LabelMultiplier
-            Dim vecID As Integer = Math.Truncate(arDrawings(drawingsCntr - 1).NestId)
+            Dim nestNumber As Integer = Math.Truncate(arDrawings(drawingsCntr - 1).NestId)
 
-            ' Builds the copy's id as vecID, a dot, cnt, "00" and vecID again, then rounds it to
-            ' six decimals with no digit grouping. For vecID 3 and cnt 2 this gives "3.2003",
+            ' Builds the copy's id as nestNumber, a dot, cnt, "00" and nestNumber again, then rounds
+            ' it to six decimals with no digit grouping. For nestNumber 3 and cnt 2 this gives "3.2003",
             ' formatted as "3.200300" and stored as 3.2003. A cnt of 10 gives 3.10003, which stays
             ' distinct from cnt 1 (3.1003).
-            Dim mystring As String = FormatNumber(vecID & "." & cnt & "00" & vecID, 6, TriState.UseDefault, TriState.UseDefault, TriState.False)
-            arDrawings(drawingsCntr).NestId = CDbl(mystring)
+            Dim copyNestId As String = FormatNumber(nestNumber & "." & cnt & "00" & nestNumber, 6, TriState.UseDefault, TriState.UseDefault, TriState.False)
+            arDrawings(drawingsCntr).NestId = CDbl(copyNestId)
         End If
 
         ' Each copy takes the first label name left in its part's list and removes it. Labels are
@@ -447,19 +447,19 @@ Partial Public Class x_frmMain
             End If
         End If
     End Sub
-    Private Sub Process_LabelMultiplier_Outside_Loop(ByRef thisSheetsToRun As Integer, ByRef drawingsCntr As Integer, prevNestId As Integer)
-        ' Appends thisSheetsToRun drawings, one per call. A count of zero or less appends none.
+    Private Sub Process_LabelMultiplier_Outside_Loop(ByRef copies As Integer, ByRef drawingsCntr As Integer, prevNestId As Integer)
+        ' Appends one drawing per copy. A count of zero or less appends none.
         ' The counter is the form's field i, which Process_LabelMultiplier_Inside_Loop reads.
-        For i = 0 To (thisSheetsToRun - 1)
+        For i = 0 To (copies - 1)
             Process_LabelMultiplier_Inside_Loop(drawingsCntr, prevNestId)
         Next i
     End Sub
 
     Private Sub PrintSheetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintSheetToolStripMenuItem.Click
-        Dim messageBoxVB As DialogResult
-        messageBoxVB = MessageBox.Show("Would you like to print all the labels on the current page?", "Important Question",
+        Dim answer As DialogResult
+        answer = MessageBox.Show("Would you like to print all the labels on the current page?", "Important Question",
                                        MessageBoxButtons.YesNo)
-        If messageBoxVB = Windows.Forms.DialogResult.Yes Then
+        If answer = Windows.Forms.DialogResult.Yes Then
             For x = 0 To arDrawings.Length - 1
                 ' Only drawings whose NestId matches the displayed nest are printed. The
                 ' shop-fitters format takes precedence over RCIM labels, which take precedence
@@ -480,10 +480,10 @@ Partial Public Class x_frmMain
     End Sub
 
     Private Sub PrintJobToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PrintJobToolStripMenuItem1.Click
-        Dim messageBoxVB As DialogResult
-        messageBoxVB = MessageBox.Show("Would you like to print all the labels in the current job?", "Important Question",
+        Dim answer As DialogResult
+        answer = MessageBox.Show("Would you like to print all the labels in the current job?", "Important Question",
                                            MessageBoxButtons.YesNo)
-        If messageBoxVB = Windows.Forms.DialogResult.Yes Then
+        If answer = Windows.Forms.DialogResult.Yes Then
             ' Every drawing is printed, including the copies made for repeated sheets and label
             ' multipliers.
             For x = 0 To arDrawings.Length - 1
@@ -520,11 +520,11 @@ Partial Public Class x_frmMain
     End Sub
 
     Private Sub Print1LabelPerPartToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Print1LabelPerPartToolStripMenuItem.Click
-        Dim messageBoxVB As DialogResult
-        messageBoxVB = MessageBox.Show("Would you like to print 1 label for each distinct part in the current job?",
+        Dim answer As DialogResult
+        answer = MessageBox.Show("Would you like to print 1 label for each distinct part in the current job?",
                                        "Important Question",
                                        MessageBoxButtons.YesNo)
-        If messageBoxVB = Windows.Forms.DialogResult.Yes AndAlso arDrawings.Length > 0 Then
+        If answer = Windows.Forms.DialogResult.Yes AndAlso arDrawings.Length > 0 Then
             ' Grab all file names in the same directory as the drawings
             Dim filePath As String = IO.Path.GetDirectoryName(arDrawings(0).WMFFilePath)
             Dim fileNames As String() = IO.Directory.GetFiles(filePath)

@@ -71,35 +71,35 @@ Partial Public Class x_frmMain
 
 	' This function checks the registry for when shop fitters is enabled
 	Public Shared Function DetermineLabelFormat() As Boolean
-		Dim nestingEnabled As Boolean = False
+		Dim shopFittersEnabled As Boolean = False
 		' Only a string value of exactly "1" gives True; a missing key or value gives False.
 		' DirectCast needs the value to be stored as a string.
 		Dim regkey As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Bravinor\TNP")
 
 		If regkey Is Nothing Then
-			nestingEnabled = False
+			shopFittersEnabled = False
 		Else
-			Dim enableNesting As String = DirectCast(regkey.GetValue("ShopFitters", ""), String)
-			If enableNesting = "1" Then
-				nestingEnabled = True
+			Dim shopFitters As String = DirectCast(regkey.GetValue("ShopFitters", ""), String)
+			If shopFitters = "1" Then
+				shopFittersEnabled = True
 			Else
-				nestingEnabled = False
+				shopFittersEnabled = False
 			End If
 			regkey.Close()
 		End If
 
-        Return nestingEnabled
+        Return shopFittersEnabled
     End Function
 
     ''' <summary>
     ''' Scales so the longer side equals psScaleFactor while keeping the aspect ratio; a square is
-    ''' treated by its height. A 300 x 150 image with factor 75 gives modVar 4, width 75 and height
+    ''' treated by its height. A 300 x 150 image with factor 75 gives divisor 4, width 75 and height
     ''' 38, because 37.5 rounds to even.
     ''' </summary>
     Private Function GetScaledImageSize(psImage As Image, psScaleFactor As Integer) As ImageDimensions
         Dim imageHeight As Integer
         Dim imageWidth As Integer
-        Dim modVar As Decimal
+        Dim divisor As Decimal
         Dim imgDimensions = New ImageDimensions()
 
         imageHeight = psImage.Height
@@ -107,13 +107,13 @@ Partial Public Class x_frmMain
 
 
         If imageHeight >= imageWidth Then
-            modVar = imageHeight / psScaleFactor
+            divisor = imageHeight / psScaleFactor
         Else
-            modVar = imageWidth / psScaleFactor
+            divisor = imageWidth / psScaleFactor
         End If
 
-        imgDimensions.Height = CInt(imageHeight / modVar)
-        imgDimensions.Width = CInt(imageWidth / modVar)
+        imgDimensions.Height = CInt(imageHeight / divisor)
+        imgDimensions.Width = CInt(imageWidth / divisor)
 
         Return imgDimensions
     End Function
