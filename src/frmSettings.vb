@@ -540,16 +540,16 @@ Public Class frmSettings
                     ' Each row advances FontSize plus a quarter of it. startY is an Integer, so
                     ' the sum is rounded with ties to even. With FontSize 10 the step is 12.5, and
                     ' rows land at 10, 22, 34, 46.
-                    startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                    startY += (Settings.FontSize + Settings.FontSize / 4)
                     e.Graphics.DrawString("DESC: X", font0, Brushes.Black, 0, startY)
-                    startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                    startY += (Settings.FontSize + Settings.FontSize / 4)
                     e.Graphics.DrawString("QTY: X", font0, Brushes.Black, 0, startY)
-                    startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                    startY += (Settings.FontSize + Settings.FontSize / 4)
                     e.Graphics.DrawString("NEST ID: X", font0, Brushes.Black, 0, startY)
-                    startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                    startY += (Settings.FontSize + Settings.FontSize / 4)
                     e.Graphics.DrawString("MATERIAL#: X", font0, Brushes.Black, 0, startY)
 
-                    startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                    startY += (Settings.FontSize + Settings.FontSize / 4)
                     ' Only when the image is on the right, two extra rows are skipped before the
                     ' header block. With the image at the bottom, it is drawn after the block
                     ' instead.
@@ -636,16 +636,16 @@ Public Class frmSettings
             Else
                 If (ShowPrefixesCheckbox.Checked = True) Then
                     e.Graphics.DrawString("PART: X", font0, Brushes.Black, 0, startY)
-                    startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                    startY += (Settings.FontSize + Settings.FontSize / 4)
                     e.Graphics.DrawString("DESC: X", font0, Brushes.Black, 0, startY)
-                    startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                    startY += (Settings.FontSize + Settings.FontSize / 4)
                     e.Graphics.DrawString("QTY: X", font0, Brushes.Black, 0, startY)
-                    startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                    startY += (Settings.FontSize + Settings.FontSize / 4)
                     e.Graphics.DrawString("NEST ID: X", font0, Brushes.Black, 0, startY)
-                    startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                    startY += (Settings.FontSize + Settings.FontSize / 4)
                     e.Graphics.DrawString("MATERIAL#: X", font0, Brushes.Black, 0, startY)
 
-                    startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                    startY += (Settings.FontSize + Settings.FontSize / 4)
                     ' Without horizontal alignment, every header gets its own row at x = 0.
                     e.Graphics.DrawString(Settings.LabelHeaders.LabelHeader1 + ": ABCDEFGHIJK", font0, Brushes.Black, 0, startY)
                     startPoint18 = New Point(0, startY)
@@ -730,16 +730,16 @@ Public Class frmSettings
         Else
             If (ShowPrefixesCheckbox.Checked = True) Then
                 e.Graphics.DrawString("PART: X", font0, Brushes.Black, 0, startY)
-                startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                startY += (Settings.FontSize + Settings.FontSize / 4)
                 e.Graphics.DrawString("DESC: X", font0, Brushes.Black, 0, startY)
-                startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                startY += (Settings.FontSize + Settings.FontSize / 4)
                 e.Graphics.DrawString("QTY: X", font0, Brushes.Black, 0, startY)
-                startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                startY += (Settings.FontSize + Settings.FontSize / 4)
                 e.Graphics.DrawString("NEST ID: X", font0, Brushes.Black, 0, startY)
-                startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                startY += (Settings.FontSize + Settings.FontSize / 4)
                 e.Graphics.DrawString("MATERIAL#: X", font0, Brushes.Black, 0, startY)
 
-                startY += (Convert.ToInt16(Settings.FontSize) + Convert.ToInt16(Settings.FontSize) / 4)
+                startY += (Settings.FontSize + Settings.FontSize / 4)
                 ' Without Label Info 5-8, only headers 1 to 4 are drawn.
                 e.Graphics.DrawString(Settings.LabelHeaders.LabelHeader1 + ": ABCDEFGHIJK", font0, Brushes.Black, 0, startY)
                 startPoint36 = New Point(0, startY)

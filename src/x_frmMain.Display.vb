@@ -552,7 +552,7 @@ Partial Public Class x_frmMain
                 ' The "-" string is laid out at the part's symbol position in scaled model units.
                 ' After textTransform flips it, its last point serves as the screen anchor for the
                 ' rotation arrow and the nest id.
-                scaledGraphics.AddString("-", System.Drawing.FontFamily.GenericSansSerif, Convert.ToInt16(1), mySettings.DisplayFontSize, New System.Drawing.PointF(CSng((arDrawings(idx).SymX + arDrawings(idx).PartCenterX - arDrawings(idx).VecX) * scaleFactor), CSng((-arDrawings(idx).VecY + arDrawings(idx).SymY + arDrawings(idx).PartCenterY) * scaleFactor)), System.Drawing.StringFormat.GenericDefault)
+                scaledGraphics.AddString("-", System.Drawing.FontFamily.GenericSansSerif, FontStyle.Bold, mySettings.DisplayFontSize, New System.Drawing.PointF(CSng((arDrawings(idx).SymX + arDrawings(idx).PartCenterX - arDrawings(idx).VecX) * scaleFactor), CSng((-arDrawings(idx).VecY + arDrawings(idx).SymY + arDrawings(idx).PartCenterY) * scaleFactor)), System.Drawing.StringFormat.GenericDefault)
                 scaledGraphics.Transform(textTransform) 'is at the last point from transform
                 Dim lastPoint1 As System.Drawing.PointF = scaledGraphics.GetLastPoint
 
@@ -564,7 +564,7 @@ Partial Public Class x_frmMain
 
                 ' The nest id starts half a font size to the right of the anchor.
                 Dim nestIDPoint As New PointF(lastPoint1.X + (mySettings.DisplayFontSize * 0.5), lastPoint1.Y)
-                scaledGraphics.AddString(arDrawings(idx).PartNestId, System.Drawing.FontFamily.GenericSansSerif, Convert.ToInt16(1), mySettings.DisplayFontSize, nestIDPoint, System.Drawing.StringFormat.GenericDefault)
+                scaledGraphics.AddString(arDrawings(idx).PartNestId, System.Drawing.FontFamily.GenericSansSerif, FontStyle.Bold, mySettings.DisplayFontSize, nestIDPoint, System.Drawing.StringFormat.GenericDefault)
 
                 ' When LabelsToPrint is "0", a clicked part's id is drawn black over its fill. In
                 ' every other case it is drawn white.

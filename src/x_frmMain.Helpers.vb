@@ -34,7 +34,7 @@ Partial Public Class x_frmMain
         Dim newWidth As Integer
 
         ' Every item must be a String for this loop.
-        For Each s As String In DirectCast(sender, ComboBox).Items
+        For Each s As String In senderComboBox.Items
             newWidth = CInt(g.MeasureString(s, font).Width)
             ' The width only grows from the current DropDownWidth, never shrinks.
             If width < newWidth Then width = newWidth

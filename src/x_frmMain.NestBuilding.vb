@@ -91,7 +91,7 @@ Partial Public Class x_frmMain
         Using srVEC As New StreamReader(arDrawings(drawingsCntr).Filename)
             ' The first seven lines are skipped. The eighth holds the part origin VecX VecY, and the
             ' ninth the first point of the first contour.
-            For i = 0 To (6)
+            For i = 0 To 6
                 srVEC.ReadLine()
             Next
             vecLine = srVEC.ReadLine
@@ -144,7 +144,7 @@ Partial Public Class x_frmMain
                         ' so a near-zero chord never reaches DrawArc. DrawLine and DrawArc take no
                         ' arguments, so x1, y1, x2, y2 and bulge1 must describe this segment before
                         ' the call.
-                        If (ObjectToDraw = 0 Or (lineLength < Math.Abs(0.001))) Then
+                        If (ObjectToDraw = 0 Or (lineLength < 0.001)) Then
                             ' If it's a line or if line length is less than 0.001
                             ' Then draw line 
                             DrawLine()
@@ -200,7 +200,7 @@ Partial Public Class x_frmMain
         '************************************************
         'If there are multiple sheets in the sym file, read it here
         '************************************************
-        lineData = (line.Split(" "))
+        lineData = line.Split(" ")
 
         ' On an enclosing-rectangle line, fields four to seven hold the corner coordinates wrapped
         ' in parentheses. These are stripped before parsing, so "(12.5" becomes 12.5.
@@ -221,7 +221,7 @@ Partial Public Class x_frmMain
             ' The sheet repeat count in field seven is read only when repeated nests are shown.
             ' Otherwise SymSheetsToRun keeps the caller's value.
             If mShowRepeatedNests Then
-                SymSheetsToRun = Convert.ToInt32(lineData(6).ToString)
+                SymSheetsToRun = Convert.ToInt32(lineData(6))
             End If
 
         End If

@@ -11,27 +11,27 @@ Partial Public Class x_frmMain
 
         yOffset = 10
 
-        e.Graphics.DrawString("Job # " & arDrawings(indexToPrint).LabelInfo1, New Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.FontSize), FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
+        e.Graphics.DrawString("Job # " & arDrawings(indexToPrint).LabelInfo1, New Font(FontFamily.GenericSansSerif, mySettings.FontSize, FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
         ' Each line moves down by the font size plus a quarter of it. The Double sum is rounded
         ' into the Integer half to even: FontSize 14 gives 17.5, stored as 18, and FontSize 10
         ' gives 12.5, stored as 12.
-        yOffset += Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4)
+        yOffset += mySettings.FontSize + (mySettings.FontSize / 4)
 
-        e.Graphics.DrawString("Item # " & arDrawings(indexToPrint).LabelInfo2, New Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.FontSize), FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
-        yOffset += Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4)
+        e.Graphics.DrawString("Item # " & arDrawings(indexToPrint).LabelInfo2, New Font(FontFamily.GenericSansSerif, mySettings.FontSize, FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
+        yOffset += mySettings.FontSize + (mySettings.FontSize / 4)
 
-        e.Graphics.DrawString("Desc # " & arDrawings(indexToPrint).PartDesc, New Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.FontSize), FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
-        yOffset += Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4)
+        e.Graphics.DrawString("Desc # " & arDrawings(indexToPrint).PartDesc, New Font(FontFamily.GenericSansSerif, mySettings.FontSize, FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
+        yOffset += mySettings.FontSize + (mySettings.FontSize / 4)
 
-        e.Graphics.DrawString("Colour: " & arDrawings(indexToPrint).MatDesc, New Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.FontSize), FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
-        yOffset += Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4)
+        e.Graphics.DrawString("Colour: " & arDrawings(indexToPrint).MatDesc, New Font(FontFamily.GenericSansSerif, mySettings.FontSize, FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
+        yOffset += mySettings.FontSize + (mySettings.FontSize / 4)
 
-        e.Graphics.DrawString("Qty# " & arDrawings(indexToPrint).LabelQty, New Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.FontSize), FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
-        yOffset += Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4)
+        e.Graphics.DrawString("Qty# " & arDrawings(indexToPrint).LabelQty, New Font(FontFamily.GenericSansSerif, mySettings.FontSize, FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
+        yOffset += mySettings.FontSize + (mySettings.FontSize / 4)
 
         ' LabelInfo4 is printed without a caption.
-        e.Graphics.DrawString(arDrawings(indexToPrint).LabelInfo4, New Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.FontSize), FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
-        yOffset += Convert.ToInt16(mySettings.FontSize) + (Convert.ToInt16(mySettings.FontSize) / 4)
+        e.Graphics.DrawString(arDrawings(indexToPrint).LabelInfo4, New Font(FontFamily.GenericSansSerif, mySettings.FontSize, FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, 0, yOffset)
+        yOffset += mySettings.FontSize + (mySettings.FontSize / 4)
 
         If mIncludePartImage Then
             If IO.File.Exists(arDrawings(indexToPrint).WMFFilePath) Then
@@ -58,12 +58,12 @@ Partial Public Class x_frmMain
         If mySettings.ShowPrinterNameLabel Then
             ' Font sizes here are in points, the default unit, while the label lines above use
             ' pixels.
-            Dim printerFont As New System.Drawing.Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.ShowPrinterNameFontSize))
+            Dim printerFont As New System.Drawing.Font(FontFamily.GenericSansSerif, mySettings.ShowPrinterNameFontSize)
             e.Graphics.DrawString(mySettings.Printer, printerFont, Brushes.Black, mySettings.ShowPrinterNameX, mySettings.ShowPrinterNameY)
         End If
 
         If mySettings.ShowDateTimeLabel Then
-            Dim printDateTime As New System.Drawing.Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.ShowDateTimeFontSize))
+            Dim printDateTime As New System.Drawing.Font(FontFamily.GenericSansSerif, mySettings.ShowDateTimeFontSize)
             ' Date.Now is turned into text in the current culture's format.
             e.Graphics.DrawString(Date.Now, printDateTime, Brushes.Black, mySettings.ShowDateTimeX, mySettings.ShowDateTimeY)
         End If
@@ -350,7 +350,7 @@ Partial Public Class x_frmMain
 			Dim pd As PrintDocument
 
 			Dim printerSettings As New PrinterSettings()
-			printerSettings.PrinterName = mySettings.Printer.ToString
+			printerSettings.PrinterName = mySettings.Printer
 
 			' Only the file name part of RCIMLabelFile is kept; the file is looked up under
 			' tnpDataLocation\Labels\RCIMLabelingConfig.
@@ -382,26 +382,26 @@ Partial Public Class x_frmMain
 				If mySettings.DoubleDownOrientation = 0 Then
 					' displayNestId is a Single and CInt rounds half to even, so it must hold a
 					' whole index into nestArr.
-					If Me.nestArr(CInt((Me.displayNestId))).materialXDIM < mySettings.DoubleDownThreshold Then
+					If Me.nestArr(CInt(Me.displayNestId)).materialXDIM < mySettings.DoubleDownThreshold Then
 						PrintDocument.PrinterSettings.Copies = mySettings.LabelMultiplier
 					Else
-						PrintDocument.PrinterSettings.Copies = Convert.ToInt16(1)
+						PrintDocument.PrinterSettings.Copies = 1
 					End If
 				ElseIf mySettings.DoubleDownOrientation = 1 Then
 					If Me.nestArr(CInt(Me.displayNestId)).materialYDIM < mySettings.DoubleDownThreshold Then
 						PrintDocument.PrinterSettings.Copies = mySettings.LabelMultiplier
 					Else
-						PrintDocument.PrinterSettings.Copies = Convert.ToInt16(1)
+						PrintDocument.PrinterSettings.Copies = 1
 					End If
 				Else
-					PrintDocument.PrinterSettings.Copies = Convert.ToInt16(1)
+					PrintDocument.PrinterSettings.Copies = 1
 				End If
 
 			Else
 				PrintDocument.PrinterSettings.Copies = mySettings.LabelMultiplier
 			End If
 		Else
-			PrintDocument.PrinterSettings.Copies = Convert.ToInt16(1)
+			PrintDocument.PrinterSettings.Copies = 1
 		End If
 
 	End Sub
@@ -416,12 +416,12 @@ Partial Public Class x_frmMain
 		i.Dispose()
 
 		If mySettings.ShowPrinterNameLabel Then
-			Dim printerFont As New System.Drawing.Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.ShowPrinterNameFontSize))
+			Dim printerFont As New System.Drawing.Font(FontFamily.GenericSansSerif, mySettings.ShowPrinterNameFontSize)
 			e.Graphics.DrawString(mySettings.Printer, printerFont, Brushes.Black, mySettings.ShowPrinterNameX, mySettings.ShowPrinterNameY)
 		End If
 
 		If mySettings.ShowDateTimeLabel Then
-			Dim printDateTime As New System.Drawing.Font(FontFamily.GenericSansSerif, Convert.ToInt16(mySettings.ShowDateTimeFontSize))
+			Dim printDateTime As New System.Drawing.Font(FontFamily.GenericSansSerif, mySettings.ShowDateTimeFontSize)
 			e.Graphics.DrawString(Date.Now, printDateTime, Brushes.Black, mySettings.ShowDateTimeX, mySettings.ShowDateTimeY)
 		End If
 
@@ -456,8 +456,8 @@ Partial Public Class x_frmMain
 			printerSettings.PrinterName = mySettings.Printer
 			Me.PrintDocument2.PrinterSettings = printerSettings
 
-			labelWidth = System.Convert.ToDouble(mySettings.LabelWidth.ToString()) * 100
-			labelHeight = System.Convert.ToDouble(mySettings.LabelHeight.ToString()) * 100
+			labelWidth = System.Convert.ToDouble(mySettings.LabelWidth) * 100
+			labelHeight = System.Convert.ToDouble(mySettings.LabelHeight) * 100
 
 			Me.PrintDocument2.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize("PageSize", labelWidth, labelHeight)
 			Me.PrintDocument2.DocumentName = arDrawings(indexToPrint).PartName
@@ -485,8 +485,8 @@ Partial Public Class x_frmMain
 			printerSettings.PrinterName = mySettings.Printer
 			Me.PrintDocument2.PrinterSettings = printerSettings
 
-			labelWidth = System.Convert.ToDouble(mySettings.LabelWidth.ToString()) * 100
-			labelHeight = System.Convert.ToDouble(mySettings.LabelHeight.ToString()) * 100
+			labelWidth = System.Convert.ToDouble(mySettings.LabelWidth) * 100
+			labelHeight = System.Convert.ToDouble(mySettings.LabelHeight) * 100
 
 			Me.PrintDocument2.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize("PageSize", labelWidth, labelHeight)
 			Me.PrintDocument2.DocumentName = arDrawings(indexToPrint).PartName
