@@ -14,8 +14,8 @@ Partial Public Class x_frmMain
     ''' </summary>
     Dim displayNestId As Single = 1
 
-    Shadows prevFormWidth As Integer = 0
-    Shadows prevFormHeight As Integer = 0
+    Dim prevFormWidth As Integer = 0
+    Dim prevFormHeight As Integer = 0
     Private WithEvents docToPrint As New PrintDocument
 
     Dim BuildYear As String = ""
@@ -62,7 +62,7 @@ Partial Public Class x_frmMain
     Dim offsetY As Single = 14
     Dim totalNests As Integer = 0
     Dim VECOffsetY As Single = 0.0
-    Private Shadows imageFile As String = ""
+    Private imageFile As String = ""
     Dim bIgnoreMouse As Boolean = True
     Dim colorIndex As Integer = 0
 
@@ -343,7 +343,6 @@ Partial Public Class x_frmMain
         Dim idx As Integer
         Dim graphx_Transform As Drawing2D.Matrix
         Dim textTransform As Drawing2D.Matrix
-        Dim myPen = New Pen(Color.SlateGray, 1)
         Dim highlightPen = New Pen(Color.SlateGray, 2)
         ' The matrix flips Y and moves the origin to 80 pixels above the client bottom, so model
         ' coordinates with Y up land on screen with Y down. With a client height of 700, model y =
@@ -583,7 +582,6 @@ Partial Public Class x_frmMain
         graphx_Transform.Dispose()
         textTransform.Dispose()
         scaledGraphics.Dispose()
-        myPen.Dispose()
         highlightPen.Dispose()
     End Sub
     Private Sub DrawRotationArrow(ByVal graphx As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal size As Integer, ByVal rotationAngle As Integer, wasClicked As Boolean)

@@ -35,7 +35,6 @@ Partial Public Class x_frmMain
     ''' </summary>
     Private Sub TransformPart(index As Integer)
         Dim transformMatrix As New Matrix()
-        transformMatrix.Reset()
 
         '=====================================
         '=========== ROTATE PART =============
@@ -48,19 +47,11 @@ Partial Public Class x_frmMain
         '=========== MOVE PART TO 0 0 =========
         '=====================================
         Dim translateMatrix As New Drawing2D.Matrix()
-        translateMatrix.Reset()
         translateMatrix.Translate(-(arDrawings(index).VecX) +
                                       arDrawings(index).SymX, -(arDrawings(index).VecY) + arDrawings(index).SymY)
         path.Transform(translateMatrix)
 
-        '=====================================
-        '=========== FLIP PART Y COORD ========
-        '=====================================
-        Dim flipXYMatrix As New Drawing2D.Matrix()
-        flipXYMatrix = New Drawing2D.Matrix(1, 0, 0, -1, 0, Me.ClientSize.Height - menuStrip1.Size.Height)
-
         arDrawings(index).Path = path
-        flipXYMatrix.Dispose()
         transformMatrix.Dispose()
         translateMatrix.Dispose()
     End Sub
