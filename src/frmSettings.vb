@@ -464,14 +464,14 @@ Public Class frmSettings
             Settings.ImageLocation = cboImageLocations.Text
         End If
 
-        Dim i As Integer
-        Dim j As Integer
+        Dim labelWidth As Integer
+        Dim labelHeight As Integer
 
         ' PaperSize takes hundredths of an inch, so a 3.0 by 2.5 label becomes 300 by 250.
-        i = CInt(Convert.ToDouble(Settings.LabelWidth) * 100)
-        j = CInt(Convert.ToDouble(Settings.LabelHeight) * 100)
+        labelWidth = CInt(Convert.ToDouble(Settings.LabelWidth) * 100)
+        labelHeight = CInt(Convert.ToDouble(Settings.LabelHeight) * 100)
 
-        printDocument1.DefaultPageSettings.PaperSize = New PaperSize("PageSize", i, j) '100ths of an inch
+        printDocument1.DefaultPageSettings.PaperSize = New PaperSize("PageSize", labelWidth, labelHeight) '100ths of an inch
         printDocument1.DocumentName = "PART"
 
         Dim dlg As New PrintPreviewDialog()
