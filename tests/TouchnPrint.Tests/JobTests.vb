@@ -1,6 +1,6 @@
 Imports TouchnPrint
 
-''' <summary>Issue "Open a job and show its nests".</summary>
+''' <summary>Opening a job and showing its nests.</summary>
 Public Class JobTests
 
     ''' <summary>A copy of the sample's task folder holding only the files that match pattern.</summary>

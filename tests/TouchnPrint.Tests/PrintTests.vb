@@ -1,6 +1,6 @@
 Imports TouchnPrint
 
-''' <summary>Issue "Print labels on this machine": every print read back from the PDF queue.</summary>
+''' <summary>Printing labels: every print read back from the PDF queue.</summary>
 Public Class PrintTests
 
     Private Shared Function Settings(form As x_frmMain) As clsSettings

@@ -1,6 +1,6 @@
 Imports TouchnPrint
 
-''' <summary>Issue "Settings dialog, part details, Help, About, Exit".</summary>
+''' <summary>The settings dialog, part details, Help, About and Exit.</summary>
 Public Class SettingsTests
 
     ''' <summary>File > Settings on a main window; inDialog does what the operator does in it.</summary>

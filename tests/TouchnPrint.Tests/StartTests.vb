@@ -1,4 +1,4 @@
-''' <summary>Issue "Build, start and CI": the start through Sub Main, empty and with a job.</summary>
+''' <summary>The start through Sub Main, empty and with a job.</summary>
 Public Class StartTests
 
     ''' <summary>Runs Sub Main with these arguments; while its window is up, look is called with it
@@ -66,8 +66,8 @@ Public Class StartTests
              End Sub)
     End Sub
 
-    ''' <summary>Issue "Print 1 Label Per Part, part images on a seven-value start": a seven-value
-    ''' start of a job whose first label's part is on no other label.</summary>
+    ''' <summary>Print 1 Label Per Part and part images after a seven-value start of a job whose
+    ''' first label's part is on no other label.</summary>
     <Fact>
     Public Sub PrintsOneLabelWithItsImageForEachDistinctPartOfASevenValueStart()
         OnUi(Sub()
