@@ -491,7 +491,7 @@ Partial Public Class x_frmMain
         End If
     End Sub
 
-    Private Sub HelpToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HelpToolStripMenuItem.Click
+    Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click
         MessageBox.Show("Touch-N-Print " & BuildYear & System.Environment.NewLine &
                         "Version Number: " & BuildVersion & System.Environment.NewLine &
                         "Build Date: " & BuildDate & System.Environment.NewLine & System.Environment.NewLine &
@@ -500,7 +500,7 @@ Partial Public Class x_frmMain
                         MessageBoxButtons.OK)
     End Sub
 
-    Private Sub HelpToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles HelpToolStripMenuItem1.Click
+    Private Sub HelpToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HelpToolStripMenuItem.Click
         Try
             ' The help file is looked for next to the executable. Any failure to start it shows
             ' the not-found message.

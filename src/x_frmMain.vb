@@ -125,8 +125,8 @@ Partial Public Class x_frmMain
         Me.PrintSheetToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.PrintJobToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.Print1LabelPerPartToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.HelpToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.openFileDialog1 = New System.Windows.Forms.OpenFileDialog()
         Me.printDocument1 = New System.Drawing.Printing.PrintDocument()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
@@ -167,7 +167,7 @@ Partial Public Class x_frmMain
         'menuStrip1
         '
         Me.menuStrip1.BackColor = System.Drawing.Color.LightGray
-        Me.menuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.PrintToolStripMenuItem1, Me.HelpToolStripMenuItem1, Me.HelpToolStripMenuItem})
+        Me.menuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.PrintToolStripMenuItem1, Me.HelpToolStripMenuItem, Me.AboutToolStripMenuItem})
         Me.menuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.menuStrip1.Name = "menuStrip1"
         Me.menuStrip1.Size = New System.Drawing.Size(775, 24)
@@ -234,17 +234,17 @@ Partial Public Class x_frmMain
         Me.Print1LabelPerPartToolStripMenuItem.Size = New System.Drawing.Size(183, 22)
         Me.Print1LabelPerPartToolStripMenuItem.Text = "Print 1 Label Per Part"
         '
-        'HelpToolStripMenuItem1
-        '
-        Me.HelpToolStripMenuItem1.Name = "HelpToolStripMenuItem1"
-        Me.HelpToolStripMenuItem1.Size = New System.Drawing.Size(44, 20)
-        Me.HelpToolStripMenuItem1.Text = "Help"
-        '
         'HelpToolStripMenuItem
         '
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
-        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(52, 20)
-        Me.HelpToolStripMenuItem.Text = "About"
+        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(44, 20)
+        Me.HelpToolStripMenuItem.Text = "Help"
+        '
+        'AboutToolStripMenuItem
+        '
+        Me.AboutToolStripMenuItem.Name = "AboutToolStripMenuItem"
+        Me.AboutToolStripMenuItem.Size = New System.Drawing.Size(52, 20)
+        Me.AboutToolStripMenuItem.Text = "About"
         '
         'openFileDialog1
         '
@@ -330,8 +330,8 @@ Partial Public Class x_frmMain
     Friend WithEvents PrintToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PrintSheetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PrintJobToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents HelpToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Print1LabelPerPartToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents NestIndexLabel As System.Windows.Forms.Label
     Friend WithEvents PrintDialog1 As PrintDialog

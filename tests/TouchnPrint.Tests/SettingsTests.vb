@@ -128,7 +128,7 @@ Public Class SettingsTests
                  Dim nextStart As New x_frmMain
                  nextStart.Show()
                  Assert.False(DirectCast(Member(nextStart, "PrintToolStripMenuItem1"), ToolStripItem).Visible)
-                 Assert.True(DirectCast(Member(nextStart, "HelpToolStripMenuItem1"), ToolStripItem).Visible)
+                 Assert.True(DirectCast(Member(nextStart, "HelpToolStripMenuItem"), ToolStripItem).Visible)
              End Sub)
     End Sub
 
@@ -156,7 +156,7 @@ Public Class SettingsTests
     Public Sub HelpAndAboutHaveWhatTheyShow()
         OnUi(Sub()
                  Dim form As New x_frmMain
-                 Dim said = Answering(Sub() ClickMenu(form, "HelpToolStripMenuItem"), DialogResult.OK)
+                 Dim said = Answering(Sub() ClickMenu(form, "AboutToolStripMenuItem"), DialogResult.OK)
                  Assert.StartsWith("Touch-N-Print 20XX" & Environment.NewLine & "Version Number: 20XX.0.0.1" & Environment.NewLine & "Build Date: ", said(0))
                  ' Help starts the help file beside the program; opening it is the Windows shell's part.
                  Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(New Uri(GetType(x_frmMain).Assembly.CodeBase).LocalPath), "TouchNPrintHelp.chm")))
