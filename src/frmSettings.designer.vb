@@ -72,12 +72,12 @@ Partial Class frmSettings
         Me.label3 = New System.Windows.Forms.Label()
         Me.label2 = New System.Windows.Forms.Label()
         Me.txtLabelWidth = New System.Windows.Forms.TextBox()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.btnPrintPreview = New System.Windows.Forms.Button()
         Me.DisplayGroupBox = New System.Windows.Forms.GroupBox()
         Me.chkHidePrintMenu = New System.Windows.Forms.CheckBox()
         Me.dspFontLabel = New System.Windows.Forms.Label()
         Me.dspFontTextBox = New System.Windows.Forms.TextBox()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.btnRestoreDefaults = New System.Windows.Forms.Button()
         Me.gbLabelsToPrint.SuspendLayout()
         Me.groupBox2.SuspendLayout()
         Me.GroupBox4.SuspendLayout()
@@ -575,15 +575,15 @@ Partial Class frmSettings
         Me.txtLabelWidth.Size = New System.Drawing.Size(61, 20)
         Me.txtLabelWidth.TabIndex = 2
         '
-        'Button2
+        'btnPrintPreview
         '
-        Me.Button2.Anchor = System.Windows.Forms.AnchorStyles.Bottom
-        Me.Button2.Location = New System.Drawing.Point(166, 588)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(99, 23)
-        Me.Button2.TabIndex = 12
-        Me.Button2.Text = "Print Preview"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.btnPrintPreview.Anchor = System.Windows.Forms.AnchorStyles.Bottom
+        Me.btnPrintPreview.Location = New System.Drawing.Point(166, 588)
+        Me.btnPrintPreview.Name = "btnPrintPreview"
+        Me.btnPrintPreview.Size = New System.Drawing.Size(99, 23)
+        Me.btnPrintPreview.TabIndex = 12
+        Me.btnPrintPreview.Text = "Print Preview"
+        Me.btnPrintPreview.UseVisualStyleBackColor = True
         '
         'DisplayGroupBox
         '
@@ -622,25 +622,25 @@ Partial Class frmSettings
         Me.dspFontTextBox.Size = New System.Drawing.Size(54, 20)
         Me.dspFontTextBox.TabIndex = 7
         '
-        'Button1
+        'btnRestoreDefaults
         '
-        Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button1.Location = New System.Drawing.Point(19, 590)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(97, 23)
-        Me.Button1.TabIndex = 10
-        Me.Button1.Text = "Restore Defaults"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.btnRestoreDefaults.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnRestoreDefaults.Location = New System.Drawing.Point(19, 590)
+        Me.btnRestoreDefaults.Name = "btnRestoreDefaults"
+        Me.btnRestoreDefaults.Size = New System.Drawing.Size(97, 23)
+        Me.btnRestoreDefaults.TabIndex = 10
+        Me.btnRestoreDefaults.Text = "Restore Defaults"
+        Me.btnRestoreDefaults.UseVisualStyleBackColor = True
         '
         'frmSettings
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(451, 623)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnRestoreDefaults)
         Me.Controls.Add(Me.DisplayGroupBox)
         Me.Controls.Add(Me.groupBox2)
-        Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.btnPrintPreview)
         Me.Controls.Add(Me.cboPrinters)
         Me.Controls.Add(Me.label1)
         Me.Controls.Add(Me.gbLabelsToPrint)
@@ -697,8 +697,8 @@ Partial Class frmSettings
     Friend WithEvents dspFontTextBox As System.Windows.Forms.TextBox
     Friend WithEvents LabelImageOffset As System.Windows.Forms.Label
     Friend WithEvents ImageOffsetX As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnRestoreDefaults As System.Windows.Forms.Button
+    Friend WithEvents btnPrintPreview As System.Windows.Forms.Button
     Friend WithEvents ShowPrefixesCheckbox As System.Windows.Forms.CheckBox
     Friend WithEvents LabelInfo58Check As System.Windows.Forms.CheckBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox

@@ -391,7 +391,7 @@ Public Class frmSettings
     ''' RestoreDefaults changes the shared settings object, and LoadData then refreshes every
     ''' control from it.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub btnRestoreDefaults_Click(sender As Object, e As EventArgs) Handles btnRestoreDefaults.Click
         Settings.RestoreDefaults()
         LoadData()
     End Sub
@@ -424,7 +424,7 @@ Public Class frmSettings
     ''' saving, so the preview uses what is on screen. Empty fields get the same fixed fallbacks as
     ''' OK.
     ''' </summary>
-    Private Sub PrintPreview_Click(sender As Object, e As EventArgs) Handles Button2.Click
+    Private Sub PrintPreview_Click(sender As Object, e As EventArgs) Handles btnPrintPreview.Click
         Settings.Printer = cboPrinters.Text
         Settings.ImageScale = txtImageScale.Value
         Settings.WMFImageOffsetX = ImageOffsetX.Value

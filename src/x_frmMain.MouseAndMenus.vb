@@ -252,7 +252,7 @@ Partial Public Class x_frmMain
 
     End Sub
 
-    Private Sub button1_Click(sender As Object, e As EventArgs) Handles button1.Click
+    Private Sub btnClear_Click(sender As Object, e As EventArgs) Handles btnClear.Click
 
         For i As Integer = 0 To arDrawings.Length - 1
             arDrawings(i).WasClicked = False

@@ -113,7 +113,7 @@ Partial Public Class x_frmMain
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(x_frmMain))
         Me.cboNests = New System.Windows.Forms.ComboBox()
-        Me.button1 = New System.Windows.Forms.Button()
+        Me.btnClear = New System.Windows.Forms.Button()
         Me.menuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.mnuFile = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuFile_Open = New System.Windows.Forms.ToolStripMenuItem()
@@ -151,18 +151,18 @@ Partial Public Class x_frmMain
         Me.cboNests.Size = New System.Drawing.Size(368, 21)
         Me.cboNests.TabIndex = 0
         '
-        'button1
+        'btnClear
         '
-        Me.button1.AutoSize = True
-        Me.button1.BackColor = System.Drawing.Color.LightGray
-        Me.button1.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.button1.Location = New System.Drawing.Point(447, 3)
-        Me.button1.Margin = New System.Windows.Forms.Padding(3, 3, 3, 0)
-        Me.button1.Name = "button1"
-        Me.button1.Size = New System.Drawing.Size(75, 23)
-        Me.button1.TabIndex = 1
-        Me.button1.Text = "Clear"
-        Me.button1.UseVisualStyleBackColor = False
+        Me.btnClear.AutoSize = True
+        Me.btnClear.BackColor = System.Drawing.Color.LightGray
+        Me.btnClear.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.btnClear.Location = New System.Drawing.Point(447, 3)
+        Me.btnClear.Margin = New System.Windows.Forms.Padding(3, 3, 3, 0)
+        Me.btnClear.Name = "btnClear"
+        Me.btnClear.Size = New System.Drawing.Size(75, 23)
+        Me.btnClear.TabIndex = 1
+        Me.btnClear.Text = "Clear"
+        Me.btnClear.UseVisualStyleBackColor = False
         '
         'menuStrip1
         '
@@ -278,7 +278,7 @@ Partial Public Class x_frmMain
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
         Me.TableLayoutPanel1.Controls.Add(Me.cboNests, 0, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.NestIndexLabel, 1, 0)
-        Me.TableLayoutPanel1.Controls.Add(Me.button1, 2, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.btnClear, 2, 0)
         Me.TableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.TableLayoutPanel1.Location = New System.Drawing.Point(0, 387)
         Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
@@ -315,7 +315,7 @@ Partial Public Class x_frmMain
     ''' of these fields moves those handlers to the new instance.
     ''' </summary>
     Friend WithEvents cboNests As System.Windows.Forms.ComboBox
-    Friend WithEvents button1 As System.Windows.Forms.Button
+    Friend WithEvents btnClear As System.Windows.Forms.Button
     Friend WithEvents menuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuFile_Open As System.Windows.Forms.ToolStripMenuItem

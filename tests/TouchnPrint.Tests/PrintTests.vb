@@ -42,7 +42,7 @@ Public Class PrintTests
                  Assert.Empty(Printed(Sub() said = Answering(Sub() ClickPart(form, 0), DialogResult.No)))
                  Assert.Equal({"This label has been previously printed. Would you like to print it again?"}, said)
                  Assert.Single(Printed(Sub() Answering(Sub() ClickPart(form, 0), DialogResult.Yes)))
-                 ClickMenu(form, "button1")
+                 ClickMenu(form, "btnClear")
                  Assert.False(Drawings(form)(0).WasClicked)
              End Sub)
     End Sub

@@ -61,7 +61,7 @@ Public Class SettingsTests
                  Dim form As New x_frmMain
                  Dim boxes As String = Nothing
                  InSettings(form, Sub(dialog)
-                                      Answering(Sub() Member(dialog, "Button1").PerformClick(), DialogResult.OK)
+                                      Answering(Sub() Member(dialog, "btnRestoreDefaults").PerformClick(), DialogResult.OK)
                                       boxes = Member(dialog, "txtLabelWidth").Text & " " & Member(dialog, "optClickedPart").Checked
                                       Member(dialog, "btnCancel").PerformClick()
                                   End Sub)
@@ -81,7 +81,7 @@ Public Class SettingsTests
                                       Member(dialog, "CheckBoxDateTime").Checked = True
                                       Member(dialog, "txtDateFS").Text = "12.5."
                                       dateSize = Member(dialog, "txtDateFS").Text
-                                      Answering(Sub() Member(dialog, "Button2").PerformClick(),
+                                      Answering(Sub() Member(dialog, "btnPrintPreview").PerformClick(),
                                                 New Action(Of Form)(Sub(preview)
                                                                         Dim control = DirectCast(preview, PrintPreviewDialog).PrintPreviewControl
                                                                         Dim info = DirectCast(Member(control, "page_infos"), Printing.PreviewPageInfo())

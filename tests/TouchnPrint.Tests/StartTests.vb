@@ -34,7 +34,7 @@ Public Class StartTests
                                   Assert.Equal("0 of 0 nests", DirectCast(Member(form, "NestIndexLabel"), Label).Text)
                                   said = Answering(Sub()
                                                        Mouse(form, "MouseClick", New Point(200, 150))
-                                                       ClickMenu(form, "button1")
+                                                       ClickMenu(form, "btnClear")
                                                        ClickMenu(form, "PrintSheetToolStripMenuItem")
                                                        ClickMenu(form, "Print1LabelPerPartToolStripMenuItem")
                                                    End Sub, DialogResult.Yes, DialogResult.Yes)
