@@ -22,7 +22,7 @@ Partial Public Class x_frmMain
         Dim y As Double
     End Structure
     Private Sub cboNests_DropDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboNests.DropDown
-        'Resize the width of the dropdown to fit the content for all combo boxes in the form. Do not use this if using ti to select size, creates issues. Use cboSizes_SelectedIndexChanged instead.
+        'Resize the width of the dropdown to fit the content.
         Dim senderComboBox As ComboBox = DirectCast(sender, ComboBox)
         ' Save the old drop down width in a variable.
         Dim width As Integer = senderComboBox.DropDownWidth
@@ -62,7 +62,7 @@ Partial Public Class x_frmMain
 
 #End Region
 
-#Region "Nest Selected a combobox (Cell One) and update the cad image to show the new nest"
+#Region "Nest"
 
     Public Class Nest
         Public materialXDIM As Double
